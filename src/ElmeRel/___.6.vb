@@ -1,0 +1,180 @@
+Imports Microsoft.Win32
+
+Namespace ElmeRel
+Partial Public Class 模板表
+    Inherits System.Windows.Forms.Form
+
+    Dim _printerName As String
+    Dim _textValue5 As String
+    Dim _textValue4 As String
+
+    Private Sub OnConfirmClick(ByVal e As System.Object, ByVal o As System.EventArgs) Handles Button1.Click
+        On Error Resume Next
+        ' Text22 is filled from cell A3 by Button5, so an empty box means no sheet has been read
+        ' and only a message is shown.
+        If Text22.Text = "" Then
+            pp6xO3MY39oHQ7l51f.AppStateHolder.TextValue31 = "产品发展部"
+            Dim f2 As FrmC = New FrmC()
+            f2.ShowDialog()
+        Else
+            If Option1.Checked = True Then
+                _isRunning = True
+                GroupBox3.Visible = False
+                Label17.Visible = False
+                Me.Width = 450
+                Me.Height = 135
+                Me.Left = 10
+                Me.Top = 10
+                ProgressBar1.Visible = True
+                StatusLabel.Visible = True
+                DetailLabel.Visible = True
+                Button6.Visible = True
+                ' Lets the resized dialog and progress controls paint before the template job runs
+                ' on the UI thread.
+                Application.DoEvents()
+                ' TextValue10 selects the template variant; any other value, including empty, runs
+                ' the default E模板.
+                If pp6xO3MY39oHQ7l51f.AppStateHolder.TextValue10 = "N模板" Then
+                    E模板N()
+                ElseIf pp6xO3MY39oHQ7l51f.AppStateHolder.TextValue10 = "Y模板" Then
+                    E模板Y()
+                Else
+                    E模板()
+                End If
+            Else
+                pp6xO3MY39oHQ7l51f.AppStateHolder.TssHelper.Show()
+                Application.DoEvents()
+
+                Dim lm As RegistryKey = Registry.CurrentUser
+                ' Opened writable and created if missing, so Cnb is always reset to "0" before W模板
+                ' runs.
+                Dim Key As RegistryKey = lm.OpenSubKey("Software\齐鲁\JHConfig", True)
+                If Key Is Nothing Then
+                    Key = lm.CreateSubKey("Software\齐鲁\JHConfig")
+                End If
+                Key.SetValue("Cnb", "0")
+                W模板()
+            End If
+            Me.Close()
+        End If
+    End Sub
+
+    Private Sub SaveSettings(ByVal e As System.Object, ByVal o As System.EventArgs) Handles Button3.Click
+        On Error Resume Next
+        Dim txe As String
+        Dim f2 As FrmC
+        Dim lm As RegistryKey, Key As RegistryKey
+        Dim t3 As String = Text3.Text
+        Dim t4 As String = Text4.Text
+        Dim t21 As String = Text21.Text
+        lm = Registry.CurrentUser
+        Key = lm.OpenSubKey(StringTable.Literals.GetString(166290), True)
+        If Key Is Nothing Then
+            Key = lm.CreateSubKey(StringTable.Literals.GetString(166324))
+        End If
+        txe = t3 & StringTable.Literals.GetString(166358) & t4 & StringTable.Literals.GetString(166364) & t21
+        Key.SetValue(StringTable.Literals.GetString(166370), txe)
+        pp6xO3MY39oHQ7l51f.AppStateHolder.TextValue31 = StringTable.Literals.GetString(166390)
+        f2 = New FrmC()
+        f2.ShowDialog()
+    End Sub
+
+    Private Sub InitWorkbookSource(ByVal e As System.Object, ByVal o As System.EventArgs) Handles Button4.Click
+        On Error Resume Next
+        If Option1.Checked = True Then
+            _textValue5 = ExcelHost.AddInAccess.ThisAddIn.Application.ActiveWorkbook.Name
+            _workbookPath = ExcelHost.AddInAccess.ThisAddIn.Application.ActiveWorkbook.FullName
+            Text1.Text = _textValue5
+            _sheetCount = ExcelHost.AddInAccess.ThisAddIn.Application.ActiveWorkbook.Sheets.Count
+        Else
+            ' The dialog stays hidden while 添加文档 runs and is shown again afterwards.
+            Me.Hide()
+            添加文档()
+            Me.Show()
+        End If
+    End Sub
+
+    Private Sub ShowActiveWorkbookInfo(ByVal e As System.Object, ByVal o As System.EventArgs) Handles Button5.Click
+        On Error Resume Next
+        _workbookName = ExcelHost.AddInAccess.ThisAddIn.Application.ActiveWorkbook.Name
+        _sheetName = ExcelHost.AddInAccess.ThisAddIn.Application.ActiveSheet().Name
+        _textValue4 = ExcelHost.AddInAccess.ThisAddIn.Application.ActiveWorkbook.Path
+        Me.Text2.Text = _workbookName + "," + _sheetName
+        Me.Text22.Text = ExcelHost.AddInAccess.ThisAddIn.Application.ActiveSheet.Range("A3").Text
+    End Sub
+
+    Private Sub ClearSharedState(ByVal e As System.Object, ByVal o As System.Windows.Forms.FormClosingEventArgs)
+        On Error Resume Next
+        pp6xO3MY39oHQ7l51f.AppStateHolder.TextValue10 = ""
+        pp6xO3MY39oHQ7l51f.AppStateHolder.TextValue11 = ""
+        pp6xO3MY39oHQ7l51f.AppStateHolder.TextValue12 = ""
+
+    End Sub
+
+    Private Sub LoadSettings(ByVal e As System.Object, ByVal o As System.EventArgs)
+        On Error Resume Next
+
+        ' This flag limits the fxh window to one showing while it keeps this value.
+        If pp6xO3MY39oHQ7l51f.AppStateHolder.TextValue25 <> "已显示广告" Then
+            Dim f3 As fxh = New fxh()
+            f3.Show()
+            pp6xO3MY39oHQ7l51f.AppStateHolder.TextValue25 = "已显示广告"
+        End If
+
+        Me.TopMost = True
+
+
+        Dim txe As String, Textx As String
+        Dim lm As RegistryKey = Registry.CurrentUser
+        Dim Key As RegistryKey = lm.OpenSubKey("Software\齐鲁\JHConfig")
+        Textx = Key.GetValue("TextXfile")
+        txe = Textx
+
+
+        Dim arr1() As String
+        arr1 = Split(txe, "|")
+        ' The stored value holds three "|"-separated fields for Text3, Text4 and Text21, in that
+        ' order; shorter values leave the boxes unchanged.
+        If Len(txe) > 2 Then
+            Text3.Text = arr1(0)
+            Text4.Text = arr1(1)
+            Text21.Text = arr1(2)
+        End If
+
+        Dim db As New Printing.PrintDocument
+        Dim j As Integer
+        Dim xp06 As Object
+        Dim xp As String
+        j = 0
+        xp06 = CreateObject("WScript.Network")
+        xp = db.PrinterSettings.PrinterName
+
+        _printerName = xp
+
+        Dim shsli As Integer
+        shsli = xp06.EnumPrinterConnections.Count
+        ' EnumPrinterConnections returns a flat list of pairs, port then printer name, so stepping
+        ' by 2 from index 1 reads only the names.
+        For i As Integer = 1 To shsli - 1 Step 2
+            Dim sht As String = xp06.EnumPrinterConnections.Item(i)
+            SelectionComboBox.Items.Add(sht)
+            ' The default printer's name only has to contain the connection name to be selected;
+            ' if several match, the last one wins.
+            If xp Like "*" & sht & "*" Then SelectionComboBox.SelectedIndex = j
+
+            ' j counts the names added so far, so it matches the combo box index of the item just
+            ' added.
+            j = j + 1
+        Next
+
+        ' Shown when no printer connection matched the default printer.
+        If SelectionComboBox.Text = "" Then
+            SelectionComboBox.Text = "图片和文件设置存放就绪"
+        End If
+
+        登陆()
+
+    End Sub
+
+End Class
+End Namespace
