@@ -118,7 +118,7 @@ Public Class MyRibbon
         f.Show()
     End Sub
     Public Sub 模板(ByVal control As Microsoft.Office.Core.IRibbonControl)
-        Dim f As New 模板文件
+        Dim f As New 模板表
         f.Show()
     End Sub
     Public Sub 查找打印(ByVal control As Microsoft.Office.Core.IRibbonControl)

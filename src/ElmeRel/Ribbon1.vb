@@ -4,6 +4,12 @@ Namespace ElmeRel
 Partial Public Class Ribbon1
     Inherits Microsoft.Office.Tools.Ribbon.RibbonBase
 
+    Private components As System.ComponentModel.IContainer
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
     ''' <summary>
     ''' MyClass.New runs this class's own parameterless constructor. Adding the ribbon to the
     ''' container makes disposing the container also dispose this ribbon.
@@ -679,7 +685,7 @@ Partial Public Class Ribbon1
     ''' their previous values, and Antony stays Nothing, which compares equal to "". So a missing
     ''' key shows the welcome window.
     ''' </summary>
-    Private Sub Ribbon1_Load(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonUIEventArgs)
+    Private Sub Ribbon1_Load(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonUIEventArgs) Handles MyBase.Load
         On Error Resume Next
         Dim Antony$
         Dim key As RegistryKey = Microsoft.Win32.Registry.CurrentUser
@@ -950,12 +956,12 @@ Partial Public Class Ribbon1
     End Sub
 
     Private Sub Button40_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button39.Click
-        Dim apvk As New 模板文件()
+        Dim apvk As New 模板表()
         apvk.Show()
     End Sub
 
     Private Sub Button23_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button40.Click
-        Dim apvk As New 模板印()
+        Dim apvk As New 模板表()
         apvk.Show()
     End Sub
 
@@ -984,7 +990,7 @@ Partial Public Class Ribbon1
     End Sub
 
     Private Sub Button11_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button16.Click
-        Dim apvk As New 模板文件N()
+        Dim apvk As New 模板印N()
         apvk.Show()
     End Sub
 

@@ -176,5 +176,24 @@ Partial Public Class 模板表
 
     End Sub
 
+    ''' <summary>
+    ''' Reads the stored values that the row checks of E模板, E模板N, E模板Y and W模板 compare.
+    ''' </summary>
+    Private Sub 登陆()
+        On Error Resume Next
+        Dim Key As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\齐鲁\JHConfig")
+        pp6xO3MY39oHQ7l51f.AppStateHolder.TextValue41 = Key.GetValue("Type")
+        pp6xO3MY39oHQ7l51f.AppStateHolder.TextValue21 = Key.GetValue("File")
+        pp6xO3MY39oHQ7l51f.AppStateHolder.TextValue06 = Key.GetValue("Serial")
+    End Sub
+
+    Private Sub OnRefreshTimerTick(ByVal sender As Object, ByVal e As EventArgs)
+        On Error Resume Next
+        If _isRunning = False Then GetRefreshTimer().Enabled = False : Exit Sub
+        If ProgressBar1.Value < ProgressBar1.Maximum Then ProgressBar1.Value = ProgressBar1.Value + 1
+        StatusLabel.Text = "正在生成，请稍候……"
+        DetailLabel.Text = ProgressBar1.Value & " / " & ProgressBar1.Maximum
+    End Sub
+
 End Class
 End Namespace

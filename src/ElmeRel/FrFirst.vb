@@ -1,0 +1,5 @@
+Namespace ElmeRel
+Public Class FrFirst
+    Inherits Form
+End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace ElmeRel
+Public Class FrmC
+    Inherits Form
+End Class
+End Namespace

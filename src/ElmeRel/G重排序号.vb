@@ -1,0 +1,5 @@
+Namespace ElmeRel
+Public Class G重排序号
+    Inherits Form
+End Class
+End Namespace

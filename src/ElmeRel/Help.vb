@@ -1,0 +1,5 @@
+Namespace ElmeRel
+Public Class Help
+    Inherits Form
+End Class
+End Namespace

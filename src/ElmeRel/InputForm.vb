@@ -1,0 +1,5 @@
+Namespace ElmeRel
+Public Class InputForm
+    Inherits Form
+End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace ElmeRel
+Public Class NoticeForm
+    Inherits Form
+End Class
+End Namespace

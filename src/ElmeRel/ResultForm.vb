@@ -1,0 +1,5 @@
+Namespace ElmeRel
+Public Class ResultForm
+    Inherits Form
+End Class
+End Namespace

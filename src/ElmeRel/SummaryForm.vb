@@ -1,0 +1,5 @@
+Namespace ElmeRel
+Public Class SummaryForm
+    Inherits Form
+End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace ElmeRel
+Public Class TSS
+    Inherits Form
+End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace ElmeRel
+Public Class fxh
+    Inherits Form
+End Class
+End Namespace

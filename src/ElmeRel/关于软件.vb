@@ -1,0 +1,5 @@
+Namespace ElmeRel
+Public Class 关于软件
+    Inherits Form
+End Class
+End Namespace

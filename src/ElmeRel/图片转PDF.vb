@@ -1,0 +1,5 @@
+Namespace ElmeRel
+Public Class 图片转PDF
+    Inherits Form
+End Class
+End Namespace

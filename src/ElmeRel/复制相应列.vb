@@ -1,0 +1,5 @@
+Namespace ElmeRel
+Public Class 复制相应列
+    Inherits Form
+End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace ElmeRel
+Public Class 定位
+    Inherits Form
+End Class
+End Namespace

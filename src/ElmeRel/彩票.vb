@@ -1,0 +1,5 @@
+Namespace ElmeRel
+Public Class 彩票
+    Inherits Form
+End Class
+End Namespace

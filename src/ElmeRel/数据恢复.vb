@@ -1,0 +1,5 @@
+Namespace ElmeRel
+Public Class 数据恢复
+    Inherits Form
+End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace ElmeRel
+Public Class 查找打印
+    Inherits Form
+End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace ElmeRel
+Public Class 清理
+    Inherits Form
+End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace ElmeRel
+Public Class 销售排名
+    Inherits Form
+End Class
+End Namespace
