@@ -44,9 +44,9 @@ Public Class Session
     ''' id, and gives the window that the click opened.</summary>
     Public Function Click(ByVal name As String) As Form
         Dim before = Application.OpenForms.Cast(Of Form).ToList()
-        Dim field = GetType(ElmeRel.Ribbon1).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance)
-        If field IsNot Nothing Then
-            CType(field.GetValue(Window.AddIn.Ribbon), Microsoft.Office.Tools.Ribbon.RibbonButton).PerformClick()
+        Dim button = GetType(ElmeRel.Ribbon1).GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance)
+        If button IsNot Nothing Then
+            CType(button.GetValue(Window.AddIn.Ribbon), Microsoft.Office.Tools.Ribbon.RibbonButton).PerformClick()
         Else
             Window.Ribbons.TabPages("TabFsExcel").Controls.OfType(Of ToolStrip).Single().Items(name).PerformClick()
         End If
