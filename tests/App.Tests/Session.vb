@@ -79,7 +79,7 @@ Public Class Session
             Else
                 Messages.Add(CStr(text.GetValue(f)))
                 Dim buttons = CType(f.GetType().GetField("buttons", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), Button())
-                Dim b = buttons.FirstOrDefault(Function(x) x IsNot Nothing AndAlso x.DialogResult = Answer)
+                Dim b = buttons.FirstOrDefault(Function(x) x IsNot Nothing AndAlso x.Text = Answer.ToString())
                 If b Is Nothing Then f.Close() Else b.PerformClick()
             End If
         Next
