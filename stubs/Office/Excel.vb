@@ -332,6 +332,7 @@ Namespace Microsoft.Office.Interop.Excel
         Friend ReadOnly Formats As New Dictionary(Of Long, String)
         Friend SelectionValue As Range
         Friend LastFind As Object()
+        Friend ReadOnly HiddenRows As New HashSet(Of Integer)
 
         Friend Sub New(ByVal book As Workbook, ByVal name As String)
             Parent = book
@@ -542,6 +543,18 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
+        ''' <summary>Whether the range's rows are hidden (only rows are hidden here).</summary>
+        Public Property Hidden As Object
+            Get
+                Return Worksheet.HiddenRows.Contains(R1)
+            End Get
+            Set(ByVal v As Object)
+                For r = R1 To R2
+                    If CBool(v) Then Worksheet.HiddenRows.Add(r) Else Worksheet.HiddenRows.Remove(r)
+                Next
+            End Set
+        End Property
+
         Public Function Offset(Optional ByVal RowOffset As Integer = 0, Optional ByVal ColumnOffset As Integer = 0) As Range
             Return New Range(Worksheet, R1 + RowOffset, C1 + ColumnOffset, R2 + RowOffset, C2 + ColumnOffset, Mode)
         End Function
@@ -702,10 +715,11 @@ Namespace Microsoft.Office.Interop.Excel
             Return CStr(v).IndexOf(CStr(What), cmp) >= 0
         End Function
 
-        ''' <summary>Prints the range: a header line, then its rows, tab-separated.</summary>
+        ''' <summary>Prints the range: a header line, then its rows that aren't hidden, tab-separated.</summary>
         Public Sub PrintOut(Optional ByVal From As Object = Nothing, Optional ByVal [To] As Object = Nothing, Optional ByVal Copies As Object = Nothing)
             Console.WriteLine("PRINT " & Worksheet.Parent.Name & " " & Worksheet.Name & " copies=" & If(Copies Is Nothing, 1, CInt(Copies)))
             For r = R1 To R2
+                If Worksheet.HiddenRows.Contains(r) Then Continue For
                 Dim cells As New List(Of String)
                 For c = C1 To C2
                     cells.Add(New Range(Worksheet, r, c, r, c).Text)
