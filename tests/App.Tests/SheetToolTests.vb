@@ -54,11 +54,11 @@ Public Class SheetToolTests
 
     <Fact>
     Public Sub DeleteRowsRemovesEachRowHoldingTheText()
-        Using s As New Session("名,备注", "甲,作废", "乙,好", "丙,已作废")
+        Using s As New Session("名,备注", "甲,作废", "乙,已作废", "丙,好")
             Dim f = CType(s.Click("Button10"), ElmeRel.删除某内容所在行)
             f.Text1.Text = "作废"
             Session.Press(f)
-            Assert.Equal({"名,备注", "乙,好"}, Session.Rows(s.App.ActiveSheet))
+            Assert.Equal({"名,备注", "丙,好"}, Session.Rows(s.App.ActiveSheet))
             f.Text1.Text = ""
             Session.Press(f)
             Assert.Equal({"共删除2行", "请输入要查找的内容！"}, s.Messages)
