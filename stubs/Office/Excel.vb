@@ -328,6 +328,7 @@ Namespace Microsoft.Office.Interop.Excel
         ''' <summary>-1 is xlSheetVisible.</summary>
         Public Property Visible As Integer = -1
         Public ReadOnly Property PageSetup As New PageSetup
+        Public ReadOnly Property Shapes As New Shapes
         Friend ReadOnly Data As New Dictionary(Of Long, Object)
         Friend ReadOnly Formats As New Dictionary(Of Long, String)
         Friend SelectionValue As Range
@@ -467,6 +468,24 @@ Namespace Microsoft.Office.Interop.Excel
         Public Property CenterFooter As String = ""
     End Class
 
+    ''' <summary>The pictures placed on a sheet, named as Excel names them.</summary>
+    Public Class Shapes
+        Inherits List(Of Shape)
+
+        Public Function AddPicture(ByVal Filename As String, ByVal LinkToFile As Object, ByVal SaveWithDocument As Object, ByVal Left As Single, ByVal Top As Single, ByVal Width As Single, ByVal Height As Single) As Shape
+            Add(New Shape With {.Name = "Picture " & (Count + 1), .Left = Left, .Top = Top, .Width = Width, .Height = Height})
+            Return Item(Count - 1)
+        End Function
+    End Class
+
+    Public Class Shape
+        Public Property Name As String
+        Public Property Left As Single
+        Public Property Top As Single
+        Public Property Width As Single
+        Public Property Height As Single
+    End Class
+
     Public Class Range
         Implements IEnumerable
         Public ReadOnly Property Worksheet As Worksheet
@@ -487,6 +506,31 @@ Namespace Microsoft.Office.Interop.Excel
         Public ReadOnly Property Column As Integer
             Get
                 Return C1
+            End Get
+        End Property
+
+        ''' <summary>In points, every column standard (48 wide) and every row standard (15 high).</summary>
+        Public ReadOnly Property Left As Double
+            Get
+                Return (C1 - 1) * 48
+            End Get
+        End Property
+
+        Public ReadOnly Property Top As Double
+            Get
+                Return (R1 - 1) * 15
+            End Get
+        End Property
+
+        Public ReadOnly Property Width As Double
+            Get
+                Return (C2 - C1 + 1) * 48
+            End Get
+        End Property
+
+        Public ReadOnly Property Height As Double
+            Get
+                Return (R2 - R1 + 1) * 15
             End Get
         End Property
 
