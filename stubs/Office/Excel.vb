@@ -330,6 +330,7 @@ Namespace Microsoft.Office.Interop.Excel
         Public ReadOnly Property PageSetup As New PageSetup
         Friend ReadOnly Data As New Dictionary(Of Long, Object)
         Friend ReadOnly Formats As New Dictionary(Of Long, String)
+        Friend ReadOnly Validations As New Dictionary(Of Long, String)
         Friend SelectionValue As Range
         Friend LastFind As Object()
 
@@ -600,6 +601,12 @@ Namespace Microsoft.Office.Interop.Excel
             End Set
         End Property
 
+        Public ReadOnly Property Validation As Validation
+            Get
+                Return New Validation With {.Cells = Me}
+            End Get
+        End Property
+
         ''' <summary>The first cell's value as its NumberFormat shows it.</summary>
         Public ReadOnly Property Text As String
             Get
@@ -728,6 +735,33 @@ Namespace Microsoft.Office.Interop.Excel
         Friend Function StoredKeys() As List(Of Long)
             Return Worksheet.Data.Keys.Where(Function(k) RowOf(k) >= R1 AndAlso RowOf(k) <= R2 AndAlso ColOf(k) >= C1 AndAlso ColOf(k) <= C2).OrderBy(Function(k) k).ToList()
         End Function
+    End Class
+
+    ''' <summary>Data validation of a range; only its list (Formula1) is kept, per cell.</summary>
+    Public Class Validation
+        Friend Cells As Range
+
+        Public Sub Add(ByVal Type As Object, Optional ByVal AlertStyle As Object = Nothing, Optional ByVal [Operator] As Object = Nothing, Optional ByVal Formula1 As Object = Nothing, Optional ByVal Formula2 As Object = Nothing)
+            For r = Cells.R1 To Cells.R2
+                For c = Cells.C1 To Cells.C2
+                    Cells.Worksheet.Validations(Key(r, c)) = CStr(Formula1)
+                Next
+            Next
+        End Sub
+
+        Public Sub Delete()
+            For r = Cells.R1 To Cells.R2
+                For c = Cells.C1 To Cells.C2
+                    Cells.Worksheet.Validations.Remove(Key(r, c))
+                Next
+            Next
+        End Sub
+
+        Public ReadOnly Property Formula1 As String
+            Get
+                Return ValueAt(Cells.Worksheet.Validations, Key(Cells.R1, Cells.C1))
+            End Get
+        End Property
     End Class
 
     Public Class FileDialog
