@@ -26,7 +26,7 @@ Public Class G数字自动补零
         If Not IsNumeric(Text1.Text) Then MsgBox("请输入数字的位数！") : Exit Sub
         For Each c In ExcelHost.AddInAccess.ThisAddIn.Application.Selection
             ' the apostrophe keeps the padded number as text
-            If TypeOf c.Value Is Double Then c.Value = "'" & CStr(c.Value).PadLeft(CInt(Text1.Text), "0"c)
+            If IsNumeric(c.Value) And Not TypeOf c.Value Is String Then c.Value = "'" & CStr(c.Value).PadLeft(CInt(Text1.Text), "0"c)
         Next
     End Sub
 End Class

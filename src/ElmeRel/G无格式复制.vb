@@ -25,8 +25,11 @@ Public Class G无格式复制
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button1.Click
         If Not Text1.Text Like "[A-Za-z]*#" Then MsgBox("请输入左上角单元格的地址，如 E1！") : Exit Sub
         Dim app = ExcelHost.AddInAccess.ThisAddIn.Application
-        Dim rng = app.Selection
-        app.Range(Text1.Text).Resize(rng.Rows.Count, rng.Columns.Count).Value = rng.Value
+        Dim rng = app.Selection, dst = app.Range(Text1.Text)
+        For Each c In rng
+            ' text keeps an apostrophe, so that "001" stays text
+            dst.Offset(c.Row - rng.Row, c.Column - rng.Column).Value = If(TypeOf c.Value Is String, "'" & c.Value, c.Value)
+        Next
     End Sub
 End Class
 End Namespace

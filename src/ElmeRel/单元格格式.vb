@@ -13,12 +13,12 @@ Public Class 单元格格式
     End Sub
 
     Private Sub InitializeComponent()
-        List1 = New ListBox With {.Location = New Point(12, 12), .Size = New Size(176, 80)}
+        List1 = New ListBox With {.Location = New Point(12, 12), .Size = New Size(176, 90)}
         List1.Items.AddRange({"常规", "0.00", "0%", "yyyy-mm-dd", "@"})
-        Button1 = New Button With {.Text = "确定", .Location = New Point(80, 100)}
+        Button1 = New Button With {.Text = "确定", .Location = New Point(80, 110)}
         Controls.AddRange({List1, Button1})
         Text = "单元格格式"
-        ClientSize = New Size(200, 135)
+        ClientSize = New Size(200, 145)
     End Sub
 
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button1.Click

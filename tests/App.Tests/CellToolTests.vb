@@ -55,13 +55,13 @@ Public Class CellToolTests
 
     <Fact>
     Public Sub CopyWithoutFormatWritesValuesAtTheAddress()
-        Using s As New Session("1,2", "3,4")
-            s.App.Range("A1").NumberFormat = "0%"
+        Using s As New Session("'007,2", "3,4")
+            s.App.Range("B1").NumberFormat = "0%"
             s.App.Range("A1:B2").Select()
             Dim f = CType(s.Click("Button44"), ElmeRel.G无格式复制)
             f.Text1.Text = "D1"
             Session.Press(f)
-            Assert.Equal({"100%,2,,1,2", "3,4,,3,4"}, Session.Rows(s.App.ActiveSheet))
+            Assert.Equal({"007,200%,,007,2", "3,4,,3,4"}, Session.Rows(s.App.ActiveSheet))
             f.Text1.Text = "1D"
             Session.Press(f)
             Assert.Single(s.Messages)
