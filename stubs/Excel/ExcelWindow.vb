@@ -152,6 +152,8 @@ Public Class ExcelWindow
                 Grid(c - 1, r - 1).Value = ws.Cells(r, c).Text
             Next
         Next
+        Dim sel = App.Selection
+        If sel.Row <= Grid.RowCount AndAlso sel.Column <= Grid.ColumnCount Then Grid.CurrentCell = Grid(sel.Column - 1, sel.Row - 1)
         SheetTabs.Items.Clear()
         Dim books As New ToolStripDropDownButton(App.ActiveWorkbook.Name)
         For Each wb As Excel.Workbook In App.Workbooks
