@@ -182,7 +182,7 @@ Partial Public Class 模板表
             .Title = "选择一个Excel工作簿"
             .InitialFileName = ExcelHost.AddInAccess.ThisAddIn.Application.ActiveWorkbook.Path
             .Show()
-            Ssd = Strings.Left(.SelectedItems(0), InStrRev(.SelectedItems(0), "\")) '获取文件路径
+            Ssd = Strings.Left(.SelectedItems(1), InStrRev(.SelectedItems(1), "\")) '获取文件路径
             If Ssd = "" Then
                 AppStateHolder.TextValue28 = "第一步，必填。请选中导入的文档。"
                 AppStateHolder.TextValue31 = "是否选中导入的文档。"
@@ -190,7 +190,7 @@ Partial Public Class 模板表
                 SFM.ShowDialog()
                 Exit Sub
             End If
-            _selectedFilePath = .SelectedItems(0)
+            _selectedFilePath = .SelectedItems(1)
             FL = Split(_selectedFilePath, "\")
             WJM = FL(UBound(FL))
             Text1.Text = WJM

@@ -154,10 +154,10 @@ Partial Public Class 模板表
                             foundCell = Nothing
                         Else
                             If IsNumeric((fieldValues(fieldIndex))) Then
-                                ' Long numeric strings get a leading double quote so the cell
+                                ' Long numeric strings get a leading apostrophe so the cell
                                 ' keeps them as text rather than converting them to a number.
                                 If Len(fieldValues(fieldIndex)) > 10 Then
-                                    fieldValues(fieldIndex) = """" + fieldValues(fieldIndex)
+                                    fieldValues(fieldIndex) = "'" + fieldValues(fieldIndex)
                                 End If
                             End If
                             ' This acts on the sheet activated above. It uses a partial,

@@ -124,11 +124,11 @@ Partial Public Class 模板表
                                 End If
                                 依赖前 = Nothing
                             Else
-                                ' Numeric text longer than 10 characters gets this prefix, and the
-                                ' prefix stays in the cell.
+                                ' Numeric text longer than 10 characters gets a leading apostrophe
+                                ' so the cell keeps it as text.
                                 If IsNumeric(JZC(n)) = True Then
                                     If Len(JZC(n)) > 10 Then
-                                        JZC(n) = "特B精L" & JZC(n)
+                                        JZC(n) = "'" & JZC(n)
                                     End If
                                 End If
                                 ' Application.Cells is the sheet selected above; LookAt 2 matches

@@ -79,7 +79,7 @@ Partial Public Class 模板表
         f2.ShowDialog()
     End Sub
 
-    Private Sub InitWorkbookSource(ByVal e As System.Object, ByVal o As System.EventArgs) Handles Button4.Click
+    Private Sub InitWorkbookSource(ByVal e As System.Object, ByVal o As System.EventArgs) Handles Button4.Click, Option1.Click, Option2.Click
         On Error Resume Next
         If Option1.Checked = True Then
             _textValue5 = ExcelHost.AddInAccess.ThisAddIn.Application.ActiveWorkbook.Name
@@ -94,7 +94,7 @@ Partial Public Class 模板表
         End If
     End Sub
 
-    Private Sub ShowActiveWorkbookInfo(ByVal e As System.Object, ByVal o As System.EventArgs) Handles Button5.Click
+    Private Sub ShowActiveWorkbookInfo(ByVal e As System.Object, ByVal o As System.EventArgs) Handles Button5.Click, Text2.Click
         On Error Resume Next
         _workbookName = ExcelHost.AddInAccess.ThisAddIn.Application.ActiveWorkbook.Name
         _sheetName = ExcelHost.AddInAccess.ThisAddIn.Application.ActiveSheet().Name
@@ -103,7 +103,7 @@ Partial Public Class 模板表
         Me.Text22.Text = ExcelHost.AddInAccess.ThisAddIn.Application.ActiveSheet.Range("A3").Text
     End Sub
 
-    Private Sub ClearSharedState(ByVal e As System.Object, ByVal o As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub ClearSharedState(ByVal e As System.Object, ByVal o As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         On Error Resume Next
         pp6xO3MY39oHQ7l51f.AppStateHolder.TextValue10 = ""
         pp6xO3MY39oHQ7l51f.AppStateHolder.TextValue11 = ""
@@ -111,7 +111,7 @@ Partial Public Class 模板表
 
     End Sub
 
-    Private Sub LoadSettings(ByVal e As System.Object, ByVal o As System.EventArgs)
+    Private Sub LoadSettings(ByVal e As System.Object, ByVal o As System.EventArgs) Handles MyBase.Load
         On Error Resume Next
 
         ' This flag limits the fxh window to one showing while it keeps this value.
@@ -193,6 +193,14 @@ Partial Public Class 模板表
         If ProgressBar1.Value < ProgressBar1.Maximum Then ProgressBar1.Value = ProgressBar1.Value + 1
         StatusLabel.Text = "正在生成，请稍候……"
         DetailLabel.Text = ProgressBar1.Value & " / " & ProgressBar1.Maximum
+    End Sub
+
+    Private Sub Button6_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button6.Click
+        _isRunning = False
+    End Sub
+
+    Private Sub Button2_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button2.Click
+        Close()
     End Sub
 
 End Class
