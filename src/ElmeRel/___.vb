@@ -97,7 +97,7 @@ Partial Class 模板表
         StatusLabel = New Label With {.Location = New Point(12, 40), .AutoSize = True, .Visible = False}
         DetailLabel = New Label With {.Location = New Point(12, 62), .AutoSize = True, .Visible = False}
         Button6 = New Button With {.Text = "停止", .Location = New Point(347, 58), .Visible = False}
-        GroupBox2 = New GroupBox With {.Text = "模板设置", .Location = New Point(8, 104), .Size = New Size(424, 200)}
+        GroupBox2 = New GroupBox With {.Text = "模板设置", .Location = New Point(8, 104), .Size = New Size(424, 212)}
         Label8 = New Label With {.Text = "数据表", .Location = New Point(10, 23), .AutoSize = True}
         Text2 = New TextBox With {.Location = New Point(70, 20), .Width = 260}
         Button5 = New Button With {.Text = "读取", .Location = New Point(338, 18)}
@@ -107,7 +107,7 @@ Partial Class 模板表
         Label5 = New Label With {.Text = "方式", .Location = New Point(10, 78), .AutoSize = True}
         Option1 = New RadioButton With {.Text = "填充并打印", .Checked = True, .Location = New Point(70, 75), .AutoSize = True}
         Option2 = New RadioButton With {.Text = "生成模板文件", .Location = New Point(170, 75), .AutoSize = True}
-        Label7 = New Label With {.Text = "（前者以当前工作簿为模板）", .Location = New Point(280, 78), .AutoSize = True}
+        Label7 = New Label With {.Text = "（前者用当前工作簿）", .Location = New Point(280, 78), .AutoSize = True}
         Label9 = New Label With {.Text = "数据列", .Location = New Point(10, 106), .AutoSize = True}
         Text3 = New TextBox With {.Location = New Point(70, 103), .Width = 200}
         Label11 = New Label With {.Text = "如 B,C", .Location = New Point(280, 106), .AutoSize = True}
@@ -120,21 +120,21 @@ Partial Class 模板表
         Text22 = New TextBox With {.Location = New Point(170, 163), .Width = 50}
         Label3 = New Label With {.Text = "行", .Location = New Point(226, 166), .AutoSize = True}
         Label10 = New Label With {.Text = "结束行取自 A3", .Location = New Point(280, 166), .AutoSize = True}
-        Label16 = New Label With {.Text = "占位符写在模板的单元格里，数据列用列字母。", .Location = New Point(10, 184), .AutoSize = True}
+        Label16 = New Label With {.Text = "占位符写在模板的单元格里，数据列用列字母。", .Location = New Point(10, 188), .AutoSize = True}
         GroupBox2.Controls.AddRange({Label8, Text2, Button5, Label12, Text1, Button4, Label5, Option1, Option2, Label7, Label9, Text3, Label11, Label4, Text4, Label6, Label2, Text21, Label1, Text22, Label3, Label10, Label16})
-        Label35 = New Label With {.Text = "打印", .Location = New Point(18, 317), .AutoSize = True}
-        Text33 = New TextBox With {.Text = "1", .Location = New Point(78, 314), .Width = 50}
-        Label36 = New Label With {.Text = "份", .Location = New Point(134, 317), .AutoSize = True}
-        Label18 = New Label With {.Text = "打印机", .Location = New Point(170, 317), .AutoSize = True}
-        SelectionComboBox = New ComboBox With {.Location = New Point(225, 314), .Width = 207}
-        Button3 = New Button With {.Text = "保存设置", .Location = New Point(78, 348)}
-        Button1 = New Button With {.Text = "确定", .Location = New Point(188, 348)}
-        Button2 = New Button With {.Text = "关闭", .Location = New Point(298, 348)}
+        Label35 = New Label With {.Text = "打印", .Location = New Point(18, 329), .AutoSize = True}
+        Text33 = New TextBox With {.Text = "1", .Location = New Point(78, 326), .Width = 50}
+        Label36 = New Label With {.Text = "份", .Location = New Point(134, 329), .AutoSize = True}
+        Label18 = New Label With {.Text = "打印机", .Location = New Point(170, 329), .AutoSize = True}
+        SelectionComboBox = New ComboBox With {.Location = New Point(225, 326), .Width = 207}
+        Button3 = New Button With {.Text = "保存设置", .Location = New Point(78, 360)}
+        Button1 = New Button With {.Text = "确定", .Location = New Point(188, 360)}
+        Button2 = New Button With {.Text = "关闭", .Location = New Point(298, 360)}
         ExtraButton = New Button With {.Visible = False}
         Controls.AddRange({GroupBox3, Label17, ProgressBar1, StatusLabel, DetailLabel, Button6, GroupBox2, Label35, Text33, Label36, Label18, SelectionComboBox, Button3, Button1, Button2, ExtraButton})
         SetRefreshTimer(New Timer(components))
         Text = "模板打印"
-        ClientSize = New Size(440, 382)
+        ClientSize = New Size(440, 394)
     End Sub
 End Class
 End Namespace

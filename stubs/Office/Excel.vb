@@ -749,7 +749,8 @@ Namespace Microsoft.Office.Interop.Excel
             Else
                 Using d As New OpenFileDialog With {.Title = Title, .Multiselect = AllowMultiSelect, .InitialDirectory = InitialFileName,
                                                     .Filter = String.Join("|", Filters.Select(Function(f) f.Key & "|" & f.Value.Replace(" ", "")).Concat({"*.*|*.*"}))}
-                    If d.ShowDialog() = DialogResult.OK Then SelectedItems.AddRange(d.FileNames)
+                    ' Excel gives the chosen files with "\" before the name, as FullName does.
+                    If d.ShowDialog() = DialogResult.OK Then SelectedItems.AddRange(d.FileNames.Select(Function(f) IO.Path.GetDirectoryName(f) & "\" & IO.Path.GetFileName(f)))
                 End Using
             End If
             Return If(SelectedItems.Count > 0, -1, 0)
