@@ -76,19 +76,15 @@ Namespace Microsoft.Office.Interop.Excel
         End Property
     End Class
 
-    Public Class Workbooks
+    ''' <summary>Workbooks and Sheets: an item by its 1-based index or by its name, ignoring case.</summary>
+    Public Class Items(Of T)
         Implements IEnumerable
-        Private ReadOnly App As Application
-        Friend ReadOnly List As New List(Of Workbook)
+        Friend ReadOnly List As New List(Of T)
 
-        Friend Sub New(ByVal app As Application)
-            Me.App = app
-        End Sub
-
-        Default Public ReadOnly Property Item(ByVal Index As Object) As Workbook
+        Default Public ReadOnly Property Item(ByVal Index As Object) As T
             Get
                 If TypeOf Index Is String Then
-                    Dim w = List.Find(Function(b) String.Equals(b.Name, CStr(Index), StringComparison.OrdinalIgnoreCase))
+                    Dim w = List.Find(Function(x) String.Equals(CObj(x).Name, CStr(Index), StringComparison.OrdinalIgnoreCase))
                     If w Is Nothing Then Throw New IndexOutOfRangeException("Subscript out of range: " & CStr(Index))
                     Return w
                 End If
@@ -105,6 +101,15 @@ Namespace Microsoft.Office.Interop.Excel
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return List.ToArray().GetEnumerator()
         End Function
+    End Class
+
+    Public Class Workbooks
+        Inherits Items(Of Workbook)
+        Private ReadOnly App As Application
+
+        Friend Sub New(ByVal app As Application)
+            Me.App = app
+        End Sub
 
         Public Function Add() As Workbook
             Dim n = 1
@@ -267,34 +272,12 @@ Namespace Microsoft.Office.Interop.Excel
     End Class
 
     Public Class Sheets
-        Implements IEnumerable
+        Inherits Items(Of Worksheet)
         Private ReadOnly Book As Workbook
-        Friend ReadOnly List As New List(Of Worksheet)
 
         Friend Sub New(ByVal book As Workbook)
             Me.Book = book
         End Sub
-
-        Default Public ReadOnly Property Item(ByVal Index As Object) As Worksheet
-            Get
-                If TypeOf Index Is String Then
-                    Dim w = List.Find(Function(s) String.Equals(s.Name, CStr(Index), StringComparison.OrdinalIgnoreCase))
-                    If w Is Nothing Then Throw New IndexOutOfRangeException("Subscript out of range: " & CStr(Index))
-                    Return w
-                End If
-                Return List(CInt(Index) - 1)
-            End Get
-        End Property
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return List.Count
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return List.ToArray().GetEnumerator()
-        End Function
 
         ''' <summary>A new sheet goes before the active one, or before/after the sheet given, and
         ''' becomes active.</summary>
