@@ -112,13 +112,18 @@ Namespace Microsoft.Office.Interop.Excel
         End Sub
 
         Public Function Add() As Workbook
+            Dim wb = NewBook()
+            wb.Sheets.Add()
+            Return wb
+        End Function
+
+        ''' <summary>An empty workbook named by the first free BookN.</summary>
+        Friend Function NewBook() As Workbook
             Dim n = 1
             While List.Exists(Function(b) b.Name = "Book" & n)
                 n += 1
             End While
-            Dim wb As New Workbook(App, "Book" & n)
-            wb.Sheets.Add()
-            Return wb
+            Return New Workbook(App, "Book" & n)
         End Function
 
         ''' <summary>Opening a workbook that is open already reverts it to its saved file.</summary>
@@ -405,11 +410,7 @@ Namespace Microsoft.Office.Interop.Excel
         Public Sub Copy(Optional ByVal Before As Object = Nothing, Optional ByVal After As Object = Nothing)
             Dim target As Workbook
             If Before Is Nothing AndAlso After Is Nothing Then
-                Dim n = 1
-                While Parent.Application.Workbooks.List.Exists(Function(b) b.Name = "Book" & n)
-                    n += 1
-                End While
-                target = New Workbook(Parent.Application, "Book" & n)
+                target = Parent.Application.Workbooks.NewBook()
             Else
                 target = CType(If(Before, After), Worksheet).Parent
             End If
