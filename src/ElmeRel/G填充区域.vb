@@ -23,7 +23,7 @@ Public Class G填充区域
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button1.Click
         Dim rng = ExcelHost.AddInAccess.ThisAddIn.Application.Selection
         Dim n = 0
-        For i = 2 To rng.Rows.Count
+        For i = If(rng.Row = 1, 2, 1) To rng.Rows.Count
             For j = 1 To rng.Columns.Count
                 If rng.Cells(i, j).Text = "" Then n += 1 : rng.Cells(i, j).Value = rng.Cells(i - 1, j).Value
             Next

@@ -23,10 +23,10 @@ Public Class G数字自动补零
     End Sub
 
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button1.Click
-        If Not IsNumeric(Text1.Text) Then MsgBox("请输入数字的位数！") : Exit Sub
+        If Not IsNumeric(Text1.Text) OrElse CInt(Text1.Text) < 1 Then MsgBox("请输入数字的位数！") : Exit Sub
         For Each c In ExcelHost.AddInAccess.ThisAddIn.Application.Selection
             ' the apostrophe keeps the padded number as text
-            If IsNumeric(c.Value) And Not TypeOf c.Value Is String Then c.Value = "'" & CStr(c.Value).PadLeft(CInt(Text1.Text), "0"c)
+            If IsNumeric(c.Value) And Not TypeOf c.Value Is String Then c.Value = "'" & If(c.Value < 0, "-", "") & CStr(Math.Abs(c.Value)).PadLeft(CInt(Text1.Text), "0"c)
         Next
     End Sub
 End Class

@@ -26,9 +26,10 @@ Public Class G无格式复制
         If Not Text1.Text Like "[A-Za-z]*#" Then MsgBox("请输入左上角单元格的地址，如 E1！") : Exit Sub
         Dim app = ExcelHost.AddInAccess.ThisAddIn.Application
         Dim rng = app.Selection, dst = app.Range(Text1.Text)
-        For Each c In rng
+        Dim cells = rng.Cast(Of Object).ToList(), vals = cells.Select(Function(c) c.Value).ToList()
+        For i = 0 To cells.Count - 1
             ' text keeps an apostrophe, so that "001" stays text
-            dst.Offset(c.Row - rng.Row, c.Column - rng.Column).Value = If(TypeOf c.Value Is String, "'" & c.Value, c.Value)
+            dst.Offset(cells(i).Row - rng.Row, cells(i).Column - rng.Column).Value = If(TypeOf vals(i) Is String, "'" & vals(i), vals(i))
         Next
     End Sub
 End Class

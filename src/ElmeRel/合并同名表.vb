@@ -29,7 +29,9 @@ Public Class 合并同名表
         Dim app = ExcelHost.AddInAccess.ThisAddIn.Application
         Dim nb = app.Workbooks.Add(), last As New Dictionary(Of String, Integer)(StringComparer.OrdinalIgnoreCase)
         For Each f In files
-            Dim wb = app.Workbooks.Open(f)
+            Dim wb = app.Workbooks.Cast(Of Object).FirstOrDefault(Function(b) b.FullName = IO.Path.GetDirectoryName(IO.Path.GetFullPath(f)) & "\" & IO.Path.GetFileName(f))
+            Dim opened = wb Is Nothing
+            If opened Then wb = app.Workbooks.Open(f)
             For Each ws In wb.Sheets
                 If Not last.ContainsKey(ws.Name) Then
                     Dim t = If(last.Count = 0, nb.Sheets(1), nb.Sheets.Add(After:=nb.Sheets(nb.Sheets.Count)))
@@ -40,7 +42,7 @@ Public Class 合并同名表
                 nb.Sheets(ws.Name).Cells(last(ws.Name) + 1, 1).Resize(u.Rows.Count, u.Columns.Count).Value = u.Value
                 last(ws.Name) += u.Rows.Count
             Next
-            wb.Close(False)
+            If opened Then wb.Close(False)
         Next
         nb.Sheets(1).Activate()
     End Sub

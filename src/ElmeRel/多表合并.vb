@@ -29,7 +29,7 @@ Public Class 多表合并
         t.Name = "合并"
         For i = 1 To wb.Sheets.Count - 1
             Dim u = wb.Sheets(i).UsedRange, k = If(n = 0, 0, 1)
-            If u.Rows.Count > k Then
+            If u.Rows.Count > k AndAlso (u.Count > 1 OrElse u.Value IsNot Nothing) Then
                 t.Cells(n + 1, 1).Resize(u.Rows.Count - k, u.Columns.Count).Value = u.Offset(k).Resize(u.Rows.Count - k).Value
                 n += u.Rows.Count - k
             End If

@@ -33,13 +33,15 @@ Public Class 提取数据
         Dim ws = app.ActiveWorkbook.Sheets.Add()
         Dim r = 0
         For Each f In My.Computer.FileSystem.GetFiles(Text1.Text, FileIO.SearchOption.SearchTopLevelOnly, "*.xlsx", "*.csv")
-            Dim wb = app.Workbooks.Open(f)
+            Dim wb = app.Workbooks.Cast(Of Object).FirstOrDefault(Function(b) b.FullName = IO.Path.GetDirectoryName(IO.Path.GetFullPath(f)) & "\" & IO.Path.GetFileName(f))
+            Dim opened = wb Is Nothing
+            If opened Then wb = app.Workbooks.Open(f)
             r += 1
             ws.Cells(r, 1).Value = wb.Name
             For c = 0 To cells.Length - 1
                 ws.Cells(r, c + 2).Value = wb.Sheets(1).Range(cells(c)).Value
             Next
-            wb.Close(False)
+            If opened Then wb.Close(False)
         Next
     End Sub
 End Class

@@ -32,7 +32,7 @@ Public Class 数据对比
 
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button1.Click
         If Not Text1.Text & "," & Text2.Text & "," & Text3.Text Like "[A-Za-z],[A-Za-z],[A-Za-z]" Then MsgBox("请输入三列的字母，如 A、B、C！") : Exit Sub
-        Dim u = ExcelHost.AddInAccess.ThisAddIn.Application.ActiveSheet.UsedRange
+        Dim u = ExcelHost.AddInAccess.ThisAddIn.Application.Range("A1", ExcelHost.AddInAccess.ThisAddIn.Application.ActiveSheet.UsedRange)
         Dim b = Enumerable.Range(2, u.Rows.Count - 1).Select(Function(r) CStr(u(r, Text2.Text).Value)).ToList()
         For r = 2 To u.Rows.Count
             u(r, Text3.Text).Value = If(b.Contains(CStr(u(r, Text1.Text).Value)), "相同", "不同")

@@ -1,7 +1,7 @@
 Namespace ElmeRel
 ''' <summary>
-''' Opens, prints and closes each .xlsx workbook of the typed folder whose file name contains the
-''' typed text.
+''' Prints each .xlsx workbook of the typed folder whose file name contains the typed text; one
+''' that isn't open is opened and closed again.
 ''' </summary>
 Public Class 查找文件打印
     Inherits Form
@@ -32,9 +32,11 @@ Public Class 查找文件打印
         If IO.Directory.Exists(Text1.Text) Then
             For Each f In IO.Directory.GetFiles(Text1.Text, "*.xlsx")
                 If Not IO.Path.GetFileName(f).Contains(Text2.Text) Then Continue For
-                Dim wb = ExcelHost.AddInAccess.ThisAddIn.Application.Workbooks.Open(f)
+                Dim wb = ExcelHost.AddInAccess.ThisAddIn.Application.Workbooks.Cast(Of Object).FirstOrDefault(Function(b) b.FullName = IO.Path.GetDirectoryName(IO.Path.GetFullPath(f)) & "\" & IO.Path.GetFileName(f))
+                Dim opened = wb Is Nothing
+                If opened Then wb = ExcelHost.AddInAccess.ThisAddIn.Application.Workbooks.Open(f)
                 wb.PrintOut()
-                wb.Close(False)
+                If opened Then wb.Close(False)
                 n += 1
             Next
         End If

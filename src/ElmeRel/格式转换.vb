@@ -30,7 +30,8 @@ Public Class 格式转换
             Dim csv = f.EndsWith(".xlsx")
             Dim target = IO.Path.ChangeExtension(f, If(csv, ".csv", ".xlsx"))
             If Not IO.File.Exists(target) Then
-                Dim wb = app.Workbooks.Open(f)
+                Dim wb = app.Workbooks.Cast(Of Object).FirstOrDefault(Function(b) b.FullName = IO.Path.GetDirectoryName(IO.Path.GetFullPath(f)) & "\" & IO.Path.GetFileName(f))
+                If wb Is Nothing Then wb = app.Workbooks.Open(f) Else wb.ActiveSheet.Copy() : wb = app.ActiveWorkbook
                 wb.SaveAs(target, If(csv, 6, 51))
                 wb.Close(False)
                 n += 1

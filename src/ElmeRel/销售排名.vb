@@ -28,11 +28,11 @@ Public Class 销售排名
 
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button1.Click
         If Not Text1.Text & "," & Text2.Text Like "[A-Za-z],[A-Za-z]" Then MsgBox("请输入金额列和排名列的字母，如 B！") : Exit Sub
-        Dim u = ExcelHost.AddInAccess.ThisAddIn.Application.ActiveSheet.UsedRange
+        Dim u = ExcelHost.AddInAccess.ThisAddIn.Application.Range("A1", ExcelHost.AddInAccess.ThisAddIn.Application.ActiveSheet.UsedRange)
         Dim a = Enumerable.Range(2, u.Rows.Count - 1).Select(Function(r) u(r, Text1.Text).Value).ToArray()
         For i = 0 To a.Length - 1
             Dim v = a(i)
-            If IsNumeric(v) Then u(i + 2, Text2.Text).Value = 1 + a.Count(Function(x) IsNumeric(x) AndAlso x > v)
+            If IsNumeric(v) Then u(i + 2, Text2.Text).Value = 1 + a.Count(Function(x) IsNumeric(x) AndAlso CDbl(x) > CDbl(v))
         Next
     End Sub
 End Class

@@ -31,7 +31,7 @@ Public Class 顺序打印
     End Sub
 
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button1.Click
-        If Text1.Text = "" Or Not IsNumeric(Text2.Text) Or Not IsNumeric(Text3.Text) OrElse CInt(Text2.Text) > CInt(Text3.Text) Then MsgBox("请输入单元格和起止号，起始号不能大于结束号！") : Exit Sub
+        If Not Text1.Text Like "[A-Za-z]*#" Or Not IsNumeric(Text2.Text) Or Not IsNumeric(Text3.Text) OrElse CInt(Text2.Text) > CInt(Text3.Text) Then MsgBox("请输入单元格和起止号，起始号不能大于结束号！") : Exit Sub
         Dim ws = ExcelHost.AddInAccess.ThisAddIn.Application.ActiveSheet
         For i = CInt(Text2.Text) To CInt(Text3.Text)
             ws.Range(Text1.Text).Value = i

@@ -29,7 +29,7 @@ Public Class CellToolTests
     <Fact>
     Public Sub FillAreaGivesEmptyCellsTheValueAbove()
         Using s As New Session("a,1", ",", "b,", ",2")
-            s.App.Range("A1:B4").Select()
+            s.App.Range("A2:B4").Select()
             Dim f = s.Click("填充")
             Session.Press(f)
             Assert.Equal({"a,1", "a,1", "b,1", "b,2"}, Session.Rows(s.App.ActiveSheet))
@@ -62,6 +62,10 @@ Public Class CellToolTests
             f.Text1.Text = "D1"
             Session.Press(f)
             Assert.Equal({"007,200%,,007,2", "3,4,,3,4"}, Session.Rows(s.App.ActiveSheet))
+            s.App.Range("A1:A2").Select()
+            f.Text1.Text = "A2"
+            Session.Press(f)
+            Assert.Equal({"007,200%,,007,2", "007,4,,3,4", "3,,,,"}, Session.Rows(s.App.ActiveSheet))
             f.Text1.Text = "1D"
             Session.Press(f)
             Assert.Single(s.Messages)

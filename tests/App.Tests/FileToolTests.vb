@@ -43,12 +43,13 @@ Public Class FileToolTests
             Dim d = Folder("a.csv=x,1" & vbLf & "y,2")
             Dim b = s.App.Workbooks.Add()
             Session.Fill(b.ActiveSheet, "u,v", "w,9")
-            b.SaveAs(Path.Combine(d, "b.xlsx")) : b.Close()
+            b.SaveAs(Path.Combine(d, "b.xlsx")) : b.ActiveSheet.Range("B2").Value = 8
+            s.App.Workbooks(1).Activate()
             Dim f = CType(s.Click("Button37"), ElmeRel.提取数据)
             Session.Type(f, "Text1", d, "Text2", "A1,B2")
             Session.Press(f)
-            Assert.Equal({"a.csv,x,2", "b.xlsx,u,9"}, Session.Rows(s.App.ActiveSheet).OrderBy(Function(r) r))
-            Assert.Equal(1, s.App.Workbooks.Count)
+            Assert.Equal({"a.csv,x,2", "b.xlsx,u,8"}, Session.Rows(s.App.Workbooks(1).ActiveSheet).OrderBy(Function(r) r))
+            Assert.Equal(2, s.App.Workbooks.Count)
         End Using
     End Sub
 
@@ -116,11 +117,12 @@ Public Class FileToolTests
             Dim d = Folder("a.csv=x,1", "c.csv=old", "c.xlsx=old")
             Dim b = s.App.Workbooks.Add()
             Session.Fill(b.ActiveSheet, "y,2")
-            b.SaveAs(Path.Combine(d, "b.xlsx")) : b.Close()
+            b.SaveAs(Path.Combine(d, "b.xlsx")) : b.ActiveSheet.Range("B1").Value = 3
             Dim f = CType(s.Click("Button35"), ElmeRel.格式转换)
             f.Text1.Text = d
             Session.Press(f)
-            Assert.Equal({"y,2"}, File.ReadAllLines(Path.Combine(d, "b.csv")))
+            Assert.Equal({"y,3"}, File.ReadAllLines(Path.Combine(d, "b.csv")))
+            Assert.Same(b, s.App.Workbooks("b.xlsx"))
             Assert.Equal({"x,1"}, Session.Rows(s.App.Workbooks.Open(Path.Combine(d, "a.xlsx")).ActiveSheet))
             Assert.Equal("old", File.ReadAllText(Path.Combine(d, "c.csv")))
             Assert.Equal({"已转换 2 个文件。"}, s.Messages)

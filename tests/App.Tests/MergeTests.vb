@@ -28,19 +28,19 @@ Public Class MergeTests
                 Session.Fill(wb.Sheets(1), "名,数", "f" & i & "," & i)
                 If i = 2 Then Session.Fill(wb.Sheets.Add(), "只在二")
                 wb.SaveAs(dir & "/b" & i & ".xlsx")
-                wb.Close()
+                If i = 3 Then wb.Sheets(1).Range("B2").Value = 4 Else wb.Close()
             Next
             Dim f = CType(s.Click("合并同名表"), ElmeRel.合并同名表)
             f.Text1.Text = dir
             Session.Press(f)
-            Assert.Equal(2, s.App.Workbooks.Count)
+            Assert.Equal(3, s.App.Workbooks.Count)
             Dim nb = s.App.ActiveWorkbook
-            Assert.Equal({"名,数", "f1,1", "名,数", "f2,2", "名,数", "f3,3"}, Session.Rows(nb.Sheets("数据")))
+            Assert.Equal({"名,数", "f1,1", "名,数", "f2,2", "名,数", "f3,4"}, Session.Rows(nb.Sheets("数据")))
             Assert.Equal({"只在二"}, Session.Rows(nb.Sheets(2)))
             f.Text1.Text = dir & "/empty"
             Session.Press(f)
             Assert.Single(s.Messages)
-            Assert.Equal(2, s.App.Workbooks.Count)
+            Assert.Equal(3, s.App.Workbooks.Count)
         End Using
         IO.Directory.Delete(dir, True)
     End Sub
@@ -49,12 +49,13 @@ Public Class MergeTests
     Public Sub MultiSheetMergeStacksRowsWithTheHeaderOnce()
         Using s As New Session("名,数", "a,1")
             Session.Fill(s.App.Sheets.Add(After:=s.App.Sheets(1)), "名,数", "b,2", "c,3")
+            s.App.Sheets.Add(Before:=s.App.Sheets(1))
             Dim f = s.Click("Button15")
             Session.Press(f)
             Assert.Equal({"名,数", "a,1", "b,2", "c,3"}, Session.Rows(s.App.Sheets("合并")))
             Session.Press(f)
             Assert.Single(s.Messages)
-            Assert.Equal(3, s.App.Sheets.Count)
+            Assert.Equal(4, s.App.Sheets.Count)
         End Using
     End Sub
 

@@ -67,7 +67,8 @@ Public Class PrintTests
             For Each name In {"报表1", "其他"}
                 Dim wb = s.App.Workbooks.Add()
                 Session.Fill(wb.ActiveSheet, name & ",1")
-                wb.SaveAs(folder & "\" & name & ".xlsx") : wb.Close()
+                wb.SaveAs(folder & "\" & name & ".xlsx")
+                If name = "其他" Then wb.Close() Else wb.ActiveSheet.Range("B1").Value = 2
             Next
             Dim f = CType(s.Click("Button36"), ElmeRel.查找文件打印)
             Session.Type(f, "Text1", folder, "Text2", "月报")
@@ -75,8 +76,8 @@ Public Class PrintTests
             Assert.Single(s.Messages)
             f.Text2.Text = "报表"
             Session.Press(f)
-            Assert.Equal({"PRINT 报表1.xlsx Sheet1 copies=1", "报表1,1"}, Printed(s))
-            Assert.Equal(1, s.App.Workbooks.Count)
+            Assert.Equal({"PRINT 报表1.xlsx Sheet1 copies=1", "报表1,2"}, Printed(s))
+            Assert.Equal(2, s.App.Workbooks.Count)
         End Using
     End Sub
 End Class

@@ -1,9 +1,9 @@
 Public Class SheetToolTests
     <Fact>
     Public Sub SortOrdersRowsBelowTheHeaderByKeyTextDescending()
-        Using s As New Session("名,号", "甲,第9号", "乙,第10号", "丙,第2号")
+        Using s As New Session(",名,号", ",甲,第9号", ",乙,第10号", ",丙,第2号")
             Dim f = CType(s.Click("Button33"), ElmeRel.自由排序)
-            f.Text1.Text = "B" : f.Option2.Checked = True
+            f.Text1.Text = "C" : f.Option2.Checked = True
             Session.Press(f)
             Assert.Equal({"名,号", "甲,第9号", "丙,第2号", "乙,第10号"}, Session.Rows(s.App.ActiveSheet))
             f.Text1.Text = "2"
@@ -14,11 +14,11 @@ Public Class SheetToolTests
 
     <Fact>
     Public Sub NumberSortOrdersByTheNumberInsideTheText()
-        Using s As New Session("名,号", "甲,第9号", "乙,第10号", "丙,第2号")
+        Using s As New Session(",名,号", ",甲,第9号", ",乙,第10号", ",丙,第2号", ",丁,")
             Dim f = CType(s.Click("Button41"), ElmeRel.自由数字排序)
-            f.Text1.Text = "b"
+            f.Text1.Text = "c"
             Session.Press(f)
-            Assert.Equal({"名,号", "丙,第2号", "甲,第9号", "乙,第10号"}, Session.Rows(s.App.ActiveSheet))
+            Assert.Equal({"名,号", "丁,", "丙,第2号", "甲,第9号", "乙,第10号"}, Session.Rows(s.App.ActiveSheet))
             f.Text1.Text = ""
             Session.Press(f)
             Assert.Single(s.Messages)
@@ -27,10 +27,11 @@ Public Class SheetToolTests
 
     <Fact>
     Public Sub RankGivesOneToTheHighestAndTiesShareARank()
-        Using s As New Session("名,额,名次", "甲,5,", "乙,9,", "丙,5,", "丁,1,", "戊,无,")
+        Using s As New Session(",名,额,名次", ",甲,'5,", ",乙,'10,", ",丙,5,", ",丁,9,", ",戊,无,")
             Dim f = CType(s.Click("销售排名"), ElmeRel.销售排名)
+            Session.Type(f, "Text1", "C", "Text2", "D")
             Session.Press(f)
-            Assert.Equal({"名,额,名次", "甲,5,2", "乙,9,1", "丙,5,2", "丁,1,4", "戊,无,"}, Session.Rows(s.App.ActiveSheet))
+            Assert.Equal({"名,额,名次", "甲,5,3", "乙,10,1", "丙,5,3", "丁,9,2", "戊,无,"}, Session.Rows(s.App.ActiveSheet))
             f.Text2.Text = "CD"
             Session.Press(f)
             Assert.Single(s.Messages)
@@ -106,8 +107,9 @@ Public Class SheetToolTests
 
     <Fact>
     Public Sub CompareTellsWhetherTheFirstColumnsValueIsInTheSecond()
-        Using s As New Session("甲,乙,结果", "1,3,", "2,1,", "3,5,")
+        Using s As New Session(",甲,乙,结果", ",1,3,", ",2,1,", ",3,5,")
             Dim f = CType(s.Click("对比"), ElmeRel.数据对比)
+            Session.Type(f, "Text1", "B", "Text2", "C", "Text3", "D")
             Session.Press(f)
             Assert.Equal({"甲,乙,结果", "1,3,相同", "2,1,不同", "3,5,相同"}, Session.Rows(s.App.ActiveSheet))
             f.Text3.Text = ""
