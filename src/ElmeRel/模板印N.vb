@@ -24,7 +24,7 @@ Public Class 模板印N
         Label2 = New Label With {.Text = "标记值", .Location = New Point(12, 45), .AutoSize = True}
         Text2 = New TextBox With {.Location = New Point(80, 42)}
         Option1 = New RadioButton With {.Text = "跳过标记行", .Checked = True, .Location = New Point(12, 72), .AutoSize = True}
-        Option2 = New RadioButton With {.Text = "只印标记行", .Location = New Point(110, 72), .AutoSize = True}
+        Option2 = New RadioButton With {.Text = "只印标记行", .Location = New Point(120, 72), .AutoSize = True}
         Button1 = New Button With {.Text = "确定", .Location = New Point(80, 102)}
         Controls.AddRange({Label1, Text1, Label2, Text2, Option1, Option2, Button1})
         Text = "模板印N"
