@@ -16,6 +16,7 @@ Public Class ExcelWindow
     Public ReadOnly SheetTabs As New ToolStrip With {.Dock = DockStyle.Bottom}
 
     Public Shared Sub Main(ByVal args As String())
+        AddHandler System.Windows.Forms.Application.ThreadException, Sub(s, e) MsgBox(e.Exception.Message)
         Dim app As New Excel.Application
         For Each a In args
             app.Workbooks.Open(IO.Path.GetFullPath(a))
@@ -30,6 +31,7 @@ Public Class ExcelWindow
         Size = New Size(1000, 640)
         Controls.AddRange({Grid, SheetTabs, Ribbons})
         AddHandler Activated, Sub() Reload()
+        AddHandler Shown, Sub() System.Windows.Forms.Application.OpenForms.Cast(Of Form).Where(Function(f) f IsNot Me).ToList().ForEach(Sub(f) f.BringToFront())
         AddHandler Grid.SelectionChanged, AddressOf SelectCells
         AddHandler Grid.CellEndEdit, Sub(s, e) App.ActiveSheet.Cells(e.RowIndex + 1, e.ColumnIndex + 1).Value = Grid(e.ColumnIndex, e.RowIndex).Value
         AddIn.Application = app
