@@ -31,7 +31,13 @@ Public Class ExcelWindow
         Size = New Size(1000, 640)
         Controls.AddRange({Grid, SheetTabs, Ribbons})
         AddHandler Activated, Sub() Reload()
-        AddHandler Shown, Sub() System.Windows.Forms.Application.OpenForms.Cast(Of Form).Where(Function(f) f IsNot Me).ToList().ForEach(Sub(f) f.BringToFront())
+        ' The add-in's windows, opened while it loaded, stay in front of Excel.
+        AddHandler Shown, Sub()
+                              For Each f In System.Windows.Forms.Application.OpenForms.Cast(Of Form).Where(Function(x) x IsNot Me).ToList()
+                                  f.Owner = Me
+                                  f.BringToFront()
+                              Next
+                          End Sub
         AddHandler Grid.SelectionChanged, AddressOf SelectCells
         AddHandler Grid.CellEndEdit, Sub(s, e) App.ActiveSheet.Cells(e.RowIndex + 1, e.ColumnIndex + 1).Value = Grid(e.ColumnIndex, e.RowIndex).Value
         AddIn.Application = app
