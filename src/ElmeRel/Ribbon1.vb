@@ -731,9 +731,11 @@ Partial Public Class Ribbon1
         ' Resume Next. The Like test on an empty jcvtx is then False, so nothing is changed.
         Dim onlineReg As RegistryKey = key.OpenSubKey("Software\Microsoft\Office\Excel\addins\ClickToCallRibbon.Connect")
         Dim jcvtx$ = onlineReg.GetValue("Description")
+        onlineReg.Close()
         If jcvtx Like "PATH*" Then
             onlineReg = key.OpenSubKey("Software\Microsoft\Office\Excel\Addins\RALDELIARibbon.Connect")
             Dim dwshd$ = onlineReg.GetValue("LoadBehavior")
+            onlineReg.Close()
             ' A missing LoadBehavior value leaves dwshd empty, and comparing "" with 3 raises a
             ' conversion error. Under Resume Next that error skips this If, so the loop below
             ' still runs.
@@ -751,8 +753,10 @@ Partial Public Class Ribbon1
             ' LoadBehavior 3 means load at startup and connected. 2 keeps the load-at-startup bit
             ' but leaves the add-in unconnected.
             allreg.SetValue("LoadBehavior", 2)
+            allreg.Close()
             allreg = tencentreg.OpenSubKey("Software\Microsoft\Office\Excel\Addins\RALDELIARibbon.Connect", True)
             allreg.SetValue("LoadBehavior", 3)
+            allreg.Close()
         End If
     End Sub
 

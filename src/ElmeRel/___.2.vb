@@ -140,11 +140,12 @@ Partial Public Class 模板表
             RSubKey = RootKey.CreateSubKey("Software\VB and VBA Program Settings\RALDELIA")
         End If
         If AppStateHolder.TextValue41 = StringTable.Literals.GetString(163468) Then
-            R值 = "@shell ""E:\apps\WinMerge\WinMergeU.exe"" /u " + AppStateHolder.TextValue21
+            R值 = "@shell ""E:\apps\WinMerge\WinMergeU.exe"" /u """ + AppStateHolder.TextValue21 + """"
         Else
             R值 = "@shell ""E:\apps\WinMerge\WinMergeU.exe"" "
         End If
         RSubKey.SetValue("Path", R值)
+        RSubKey.Close()
         AppStateHolder.TssHelper.Close()
         If AppStateHolder.TextValue50 = StringTable.Literals.GetString(163512) Then  '排序
             Dim SFM As New ResultForm

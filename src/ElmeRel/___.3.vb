@@ -46,12 +46,9 @@ Partial Public Class 模板表
 
         TypeText = Text4.Text
         TypeText = Replace(TypeText, " ", "")
-        ' Splitting happens only when a comma has a character on each side, so a single name is
-        ' never split.
-        If TypeText Like "*?,?*" Then
-            typeParts = Split(TypeText, ",")
-            typeUpper = UBound(typeParts)
-        End If
+        ' Each comma-separated name is one placeholder; a single name gives one.
+        typeParts = Split(TypeText, ",")
+        typeUpper = UBound(typeParts)
 
         For typeIndex = 0 To typeUpper
             fieldNames(typeIndex) = typeParts(typeIndex)
@@ -88,10 +85,8 @@ Partial Public Class 模板表
             ExcelHost.AddInAccess.ThisAddIn.Application.Sheets(_sheetName).Select()
             columnText = Text3.Text
             columnText = Replace(columnText, " ", "")
-            If columnText Like "*?,?*" Then
-                columnParts = Split(columnText, ",")
-                columnUpper = UBound(columnParts)
-            End If
+            columnParts = Split(columnText, ",")
+            columnUpper = UBound(columnParts)
             For columnIndex = 0 To columnUpper
                 columnName = columnParts(columnIndex)
                 fieldValues(columnIndex) = ExcelHost.AddInAccess.ThisAddIn.Application.Cells(rowIndex, columnName).Value
@@ -141,15 +136,15 @@ Partial Public Class 模板表
                                 firstAddress = foundCell.Address
                                 ExcelHost.AddInAccess.ThisAddIn.Application.Sheets(sheetIndex).Range(firstAddress).Value = fieldValues(fieldIndex)
                                 ' FindNext wraps to the first match, so the loop ends on returning
-                                ' to firstAddress.
+                                ' to firstAddress, or when no match is left.
                                 Do
                                     foundCell = ExcelHost.AddInAccess.ThisAddIn.Application.Sheets(sheetIndex).UsedRange.FindNext(foundCell)
 
-                                    If foundCell.Address <> firstAddress Then
+                                    If Not foundCell Is Nothing AndAlso foundCell.Address <> firstAddress Then
                                         nextAddress = foundCell.Address
                                         ExcelHost.AddInAccess.ThisAddIn.Application.Sheets(sheetIndex).Range(nextAddress).Value = fieldValues(fieldIndex)
                                     End If
-                                Loop While foundCell.Address <> firstAddress
+                                Loop While Not foundCell Is Nothing AndAlso foundCell.Address <> firstAddress
                             End If
                             foundCell = Nothing
                         Else
@@ -175,6 +170,8 @@ Partial Public Class 模板表
             For printIndex = 1 To printCopies
                 ExcelHost.AddInAccess.ThisAddIn.Application.ActiveWorkbook.PrintOut(Copies:=1)
             Next
+            ' The filled template is closed unsaved, so the next row opens it with its placeholders.
+            ExcelHost.AddInAccess.ThisAddIn.Application.Workbooks(pathParts(pathUpper)).Close(SaveChanges:=False)
 
             ' Clearing the array stops one row's values from carrying into the next row.
             ReDim fieldValues(500)

@@ -18,7 +18,7 @@ Partial Public Class 模板表
         '获取 文件依赖列 
         A = Text4.Text
         A = Replace(A, StringTable.Literals.GetString(164536), StringTable.Literals.GetString(164542))
-        If A Like "*,*" Then 数组1 = Split(A, StringTable.Literals.GetString(164558)) : 键r = UBound(数组1)
+        数组1 = Split(A, StringTable.Literals.GetString(164558)) : 键r = UBound(数组1)
         For k = 0 To 键r
             JZO(k) = 数组1(k)
         Next
@@ -60,7 +60,7 @@ Partial Public Class 模板表
                 数据表头 = Replace(数据表头, StringTable.Literals.GetString(164702), StringTable.Literals.GetString(164708))
                 ' Columns are matched to placeholders by position, so entry K here fills
                 ' placeholder K of the first list.
-                If 数据表头 Like "*,*" Then 数组2 = Split(数据表头, StringTable.Literals.GetString(164724)) : 数值 = UBound(数组2)
+                数组2 = Split(数据表头, StringTable.Literals.GetString(164724)) : 数值 = UBound(数组2)
                 For K = 0 To 数值
                     Cn = 数组2(K)
                     JZC(K) = AddInAccess.ThisAddIn.Application.Cells(G, Cn).Value   '获取其对应的依赖列的数值
@@ -113,14 +113,14 @@ Partial Public Class 模板表
                                     依赖前Addr = 依赖前.Address
                                     AddInAccess.ThisAddIn.Application.Sheets(键r).Range(依赖前Addr).Value = JZC(n)
                                     ' FindNext wraps around the sheet, so the loop ends when it
-                                    ' comes back to the first found address.
+                                    ' comes back to the first found address, or finds nothing more.
                                     Do
                                         依赖前 = AddInAccess.ThisAddIn.Application.Sheets(键r).Cells.FindNext(依赖前)
-                                        If 依赖前.Address <> 依赖前Addr Then
+                                        If Not 依赖前 Is Nothing AndAlso 依赖前.Address <> 依赖前Addr Then
                                             依赖后Addr = 依赖前.Address
                                             AddInAccess.ThisAddIn.Application.Sheets(键r).Range(依赖后Addr).Value = JZC(n)
                                         End If
-                                    Loop While 依赖前.Address <> 依赖前Addr
+                                    Loop While Not 依赖前 Is Nothing AndAlso 依赖前.Address <> 依赖前Addr
                                 End If
                                 依赖前 = Nothing
                             Else
@@ -146,6 +146,8 @@ Partial Public Class 模板表
                 For K = 1 To 份数
                     AddInAccess.ThisAddIn.Application.ActiveWorkbook.PrintOut(Copies:=1)
                 Next
+                ' Close the filled template unsaved, so the next row opens it with its placeholders.
+                AddInAccess.ThisAddIn.Application.Workbooks(数组10(数3)).Close(SaveChanges:=False)
                 ' Clear the values so a short list for the next row cannot reuse this row's
                 ' entries.
                 ReDim JZC(500)

@@ -37,13 +37,11 @@ Partial Public Class 模板表
 
         S = Text4.Text
 
-        ' Both separator spellings split the same way. Without a separator, M stays 0.
+        ' Both separator spellings split the same way. Without a separator, the one token is arr(0).
         S = Replace(S, "｛!＝｝", "｛＝｝")
 
-        If S Like "*｛＝｝*" Then
-            arr = Split(S, "｛＝｝")
-            M = UBound(arr)
-        End If
+        arr = Split(S, "｛＝｝")
+        M = UBound(arr)
 
         For j = 0 To M
             sendarr(j) = arr(j)
@@ -88,10 +86,8 @@ Partial Public Class 模板表
 
                 SHeetn = Replace(SHeetn, "｛!＝｝", "｛＝｝")
 
-                If SHeetn Like "*｛＝｝*" Then
-                    jcbhdarr = Split(SHeetn, "｛＝｝")
-                    E = UBound(jcbhdarr)
-                End If
+                jcbhdarr = Split(SHeetn, "｛＝｝")
+                E = UBound(jcbhdarr)
 
                 ' Column values are paired with the tokens from Text4 by index, so both lists must
                 ' list their entries in the same order.
@@ -99,6 +95,8 @@ Partial Public Class 模板表
                     n0 = jcbhdarr(gj)
                     tMODEarr(gj) = CallByName(ExcelHost.AddInAccess.ThisAddIn.Application.Cells(k, n0), StringTable.Literals.GetString(165552), CallType.Get)
                 Next gj
+                ' The copy has been read; closing it keeps one copy a row from piling up in Excel.
+                If ExcelHost.AddInAccess.ThisAddIn.Application.ActiveWorkbook.Name <> _workbookName Then ExcelHost.AddInAccess.ThisAddIn.Application.ActiveWorkbook.Close(SaveChanges:=False)
 
                 If AppState.TextValue41 = "Excel文件" Then
                     If Dir(AppState.TextValue21, 0) = "" Then : AppState.TextValue02 = "模板文件丢失！" : End If
@@ -141,22 +139,22 @@ Partial Public Class 模板表
                             ' replacement text longer than 255 characters; each matching cell is
                             ' found and overwritten whole instead.
                             If Len(tMODEarr(i)) > 254 Then
-                                ranger = CallByName(ExcelHost.AddInAccess.ThisAddIn.Application.Sheets(q0), StringTable.Literals.GetString(165856), CallType.Get).Find(sendarr(i), , 2, 1)
+                                ranger = CallByName(ExcelHost.AddInAccess.ThisAddIn.Application.Sheets(q0), StringTable.Literals.GetString(165856), CallType.Get).Find(sendarr(i), , , 2, 1)
                                 If Not ranger Is Nothing Then
                                     FindC = ranger.Address
                                     With ExcelHost.AddInAccess.ThisAddIn.Application.Sheets(q0).Range(FindC)
                                         .Value = tMODEarr(i)
                                         ' The search repeats from the last hit and ends once it
-                                        ' wraps back to the first address found.
+                                        ' wraps back to the first address found, or finds nothing more.
                                         Do
-                                            ranger = CallByName(ExcelHost.AddInAccess.ThisAddIn.Application.Sheets(q0), StringTable.Literals.GetString(165968), CallType.Get).Find(ranger)
-                                            If ranger.Address <> FindC Then
+                                            ranger = CallByName(ExcelHost.AddInAccess.ThisAddIn.Application.Sheets(q0), StringTable.Literals.GetString(165968), CallType.Get).FindNext(ranger)
+                                            If Not ranger Is Nothing AndAlso ranger.Address <> FindC Then
                                                 TofindC = ranger.Address
                                                 With ExcelHost.AddInAccess.ThisAddIn.Application.Sheets(q0).Range(TofindC)
                                                     .Value = tMODEarr(i)
                                                 End With
                                             End If
-                                        Loop While ranger.Address <> FindC
+                                        Loop While Not ranger Is Nothing AndAlso ranger.Address <> FindC
                                     End With
                                 End If
                                 ranger = Nothing
@@ -184,6 +182,8 @@ Partial Public Class 模板表
                 For gm = 1 To THCopys
                     ExcelHost.AddInAccess.ThisAddIn.Application.ActiveWorkbook.PrintOut(, , 1)
                 Next gm
+                ' The filled template is closed unsaved, so the next row opens it with its placeholders.
+                ExcelHost.AddInAccess.ThisAddIn.Application.Workbooks(SHEETS(nBook)).Close(SaveChanges:=False)
 
                 ' Clears the previous row's values so they cannot carry into the next row.
                 ReDim tMODEarr(500)

@@ -10,9 +10,9 @@ Partial Public Class 模板表
 
     Private Sub OnConfirmClick(ByVal e As System.Object, ByVal o As System.EventArgs) Handles Button1.Click
         On Error Resume Next
-        ' Text22 is filled from cell A3 by Button5, so an empty box means no sheet has been read
-        ' and only a message is shown.
-        If Text22.Text = "" Then
+        ' Text22 is filled from cell A3 by Button5, so an empty box means no sheet has been read;
+        ' then, or when a row box holds no number, only a message is shown.
+        If Not IsNumeric(Text21.Text) Or Not IsNumeric(Text22.Text) Then
             pp6xO3MY39oHQ7l51f.AppStateHolder.TextValue31 = "产品发展部"
             Dim f2 As FrmC = New FrmC()
             f2.ShowDialog()
@@ -53,6 +53,7 @@ Partial Public Class 模板表
                     Key = lm.CreateSubKey("Software\齐鲁\JHConfig")
                 End If
                 Key.SetValue("Cnb", "0")
+                Key.Close()
                 W模板()
             End If
             Me.Close()
@@ -74,6 +75,7 @@ Partial Public Class 模板表
         End If
         txe = t3 & StringTable.Literals.GetString(166358) & t4 & StringTable.Literals.GetString(166364) & t21
         Key.SetValue(StringTable.Literals.GetString(166370), txe)
+        Key.Close()
         pp6xO3MY39oHQ7l51f.AppStateHolder.TextValue31 = StringTable.Literals.GetString(166390)
         f2 = New FrmC()
         f2.ShowDialog()
@@ -128,6 +130,7 @@ Partial Public Class 模板表
         Dim lm As RegistryKey = Registry.CurrentUser
         Dim Key As RegistryKey = lm.OpenSubKey("Software\齐鲁\JHConfig")
         Textx = Key.GetValue("TextXfile")
+        Key.Close()
         txe = Textx
 
 
@@ -160,7 +163,7 @@ Partial Public Class 模板表
             SelectionComboBox.Items.Add(sht)
             ' The default printer's name only has to contain the connection name to be selected;
             ' if several match, the last one wins.
-            If xp Like "*" & sht & "*" Then SelectionComboBox.SelectedIndex = j
+            If InStr(xp, sht) > 0 Then SelectionComboBox.SelectedIndex = j
 
             ' j counts the names added so far, so it matches the combo box index of the item just
             ' added.

@@ -30,10 +30,14 @@ Public Class TemplateTests
             Assert.Equal({"FrmC"}, s.Messages)
             f = Open(s)
             Assert.Equal({"模板.xlsx", "Book1,Sheet1", "3"}, {f.Text1.Text, f.Text2.Text, f.Text22.Text})
-            Session.Type(f, "Text3", "B,C", "Text4", "{姓名},{编号}")
+            Session.Type(f, "Text21", "x")
+            Session.Press(f)
+            Assert.Equal({"FrmC", "FrmC"}, s.Messages)
+            Session.Type(f, "Text21", "2", "Text3", "B,C", "Text4", "{姓名},{编号}")
             Session.Press(f)
             Assert.Equal(Print("姓名,张三|编号,12345678901234", "姓名,李四|编号,7"), s.Printed.ToString())
             Assert.Empty(Application.OpenForms.OfType(Of ElmeRel.模板表))
+            Assert.Equal(1, s.App.Workbooks.Count)
         End Using
     End Sub
 
@@ -54,6 +58,34 @@ Public Class TemplateTests
             Assert.Equal(Print("李四", "12345678901"), s.Printed.ToString())
             Assert.Equal("", AppStateHolder.TextValue10)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub EachVariantFillsOneFieldOrTwoLongOnesAndClosesWhatItOpened()
+        Dim a = New String("甲"c, 300), b = New String("乙"c, 300)
+        For Each kind In {"E", "N", "Y"}
+            For Each two In {False, True}
+                Using s As New Session("行,甲,乙,标记", "2," & a & "," & b & ",")
+                    Template(s, "{甲},{乙}", "{甲}")
+                    If kind = "E" Then
+                        s.Click("模板打印")
+                    Else
+                        Dim n = s.Click("Button20")
+                        Session.Type(n, "Text1", "D", "Text2", "已印")
+                        CType(Session.Field(n, "Option2"), RadioButton).Checked = kind = "Y"
+                        Session.Press(n)
+                    End If
+                    Dim f = Open(s)
+                    ' N splits its lists on the ids of the hidden separators, Y on ｛＝｝.
+                    Dim cols = If(kind = "N", "B164724C", If(kind = "Y", "B｛＝｝C", "B,C")), names = If(kind = "N", "{甲}164558{乙}", If(kind = "Y", "{甲}｛＝｝{乙}", "{甲},{乙}"))
+                    Session.Type(f, "Text3", If(two, cols, "B"), "Text4", If(two, names, "{甲}"), "Text22", "2")
+                    Session.Press(f)
+                    ' Y reads its row values through hidden strings, so it fills the placeholders with nothing.
+                    Assert.Equal(Print(If(kind = "Y", If(two, "", "{乙}"), a & "," & If(two, b, "{乙}") & "|" & a & ",")), s.Printed.ToString())
+                    Assert.Equal(1, s.App.Workbooks.Count)
+                End Using
+            Next
+        Next
     End Sub
 
     <Fact>
