@@ -1,5 +1,4 @@
 Imports Excel = Microsoft.Office.Interop.Excel
-Imports pp6xO3MY39oHQ7l51f
 Namespace ElmeRel
 Partial Public Class 模板表
     Inherits System.Windows.Forms.Form

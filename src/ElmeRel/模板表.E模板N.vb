@@ -1,7 +1,6 @@
 Imports Excel = Microsoft.Office.Interop.Excel
 Imports System.Windows.Forms
 Imports ExcelHost
-Imports pp6xO3MY39oHQ7l51f
 
 Namespace ElmeRel
 Partial Public Class 模板表

@@ -1,5 +1,4 @@
 Imports Microsoft.Office.Interop
-Imports pp6xO3MY39oHQ7l51f
 
 Namespace ElmeRel
 Partial Public Class 模板表

@@ -1,4 +1,3 @@
-Imports pp6xO3MY39oHQ7l51f
 Imports Microsoft.Office.Core
 Imports Microsoft.Win32
 

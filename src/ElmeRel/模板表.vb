@@ -13,7 +13,7 @@ Partial Public Class 模板表
         ' Text22 is filled from cell A3 by Button5, so an empty box means no sheet has been read;
         ' then, or when a row box holds no number, only a message is shown.
         If Not IsNumeric(Text21.Text) Or Not IsNumeric(Text22.Text) Then
-            pp6xO3MY39oHQ7l51f.AppStateHolder.TextValue31 = "产品发展部"
+            AppStateHolder.TextValue31 = "产品发展部"
             Dim f2 As FrmC = New FrmC()
             f2.ShowDialog()
         Else
@@ -34,15 +34,15 @@ Partial Public Class 模板表
                 Application.DoEvents()
                 ' TextValue10 selects the template variant; any other value, including empty, runs
                 ' the default E模板.
-                If pp6xO3MY39oHQ7l51f.AppStateHolder.TextValue10 = "N模板" Then
+                If AppStateHolder.TextValue10 = "N模板" Then
                     E模板N()
-                ElseIf pp6xO3MY39oHQ7l51f.AppStateHolder.TextValue10 = "Y模板" Then
+                ElseIf AppStateHolder.TextValue10 = "Y模板" Then
                     E模板Y()
                 Else
                     E模板()
                 End If
             Else
-                pp6xO3MY39oHQ7l51f.AppStateHolder.TssHelper.Show()
+                AppStateHolder.TssHelper.Show()
                 Application.DoEvents()
 
                 Dim lm As RegistryKey = Registry.CurrentUser
@@ -76,7 +76,7 @@ Partial Public Class 模板表
         txe = t3 & StringTable.Literals.GetString(166358) & t4 & StringTable.Literals.GetString(166364) & t21
         Key.SetValue(StringTable.Literals.GetString(166370), txe)
         Key.Close()
-        pp6xO3MY39oHQ7l51f.AppStateHolder.TextValue31 = StringTable.Literals.GetString(166390)
+        AppStateHolder.TextValue31 = StringTable.Literals.GetString(166390)
         f2 = New FrmC()
         f2.ShowDialog()
     End Sub
@@ -107,9 +107,9 @@ Partial Public Class 模板表
 
     Private Sub ClearSharedState(ByVal e As System.Object, ByVal o As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         On Error Resume Next
-        pp6xO3MY39oHQ7l51f.AppStateHolder.TextValue10 = ""
-        pp6xO3MY39oHQ7l51f.AppStateHolder.TextValue11 = ""
-        pp6xO3MY39oHQ7l51f.AppStateHolder.TextValue12 = ""
+        AppStateHolder.TextValue10 = ""
+        AppStateHolder.TextValue11 = ""
+        AppStateHolder.TextValue12 = ""
 
     End Sub
 
@@ -117,10 +117,10 @@ Partial Public Class 模板表
         On Error Resume Next
 
         ' This flag limits the fxh window to one showing while it keeps this value.
-        If pp6xO3MY39oHQ7l51f.AppStateHolder.TextValue25 <> "已显示广告" Then
+        If AppStateHolder.TextValue25 <> "已显示广告" Then
             Dim f3 As fxh = New fxh()
             f3.Show()
-            pp6xO3MY39oHQ7l51f.AppStateHolder.TextValue25 = "已显示广告"
+            AppStateHolder.TextValue25 = "已显示广告"
         End If
 
         Me.TopMost = True
@@ -185,9 +185,9 @@ Partial Public Class 模板表
     Private Sub 登陆()
         On Error Resume Next
         Dim Key As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\齐鲁\JHConfig")
-        pp6xO3MY39oHQ7l51f.AppStateHolder.TextValue41 = Key.GetValue("Type")
-        pp6xO3MY39oHQ7l51f.AppStateHolder.TextValue21 = Key.GetValue("File")
-        pp6xO3MY39oHQ7l51f.AppStateHolder.TextValue06 = Key.GetValue("Serial")
+        AppStateHolder.TextValue41 = Key.GetValue("Type")
+        AppStateHolder.TextValue21 = Key.GetValue("File")
+        AppStateHolder.TextValue06 = Key.GetValue("Serial")
     End Sub
 
     Private Sub OnRefreshTimerTick(ByVal sender As Object, ByVal e As EventArgs)

@@ -1,4 +1,4 @@
-Imports pp6xO3MY39oHQ7l51f
+Imports ElmeRel
 
 Public Class TemplateTests
     ''' <summary>A new workbook of these rows, saved as the template 模板.xlsx and left active.</summary>

@@ -1,8 +1,7 @@
 Imports System.Windows.Forms
 Imports Microsoft.Office.Core
-Imports ElmeRel
 
-Namespace pp6xO3MY39oHQ7l51f
+Namespace ElmeRel
 Friend Module AppStateHolder
     ''' <summary>
     ''' String fields without an initializer start as Nothing, not "".
