@@ -21,7 +21,7 @@ Public Class FrmC
     End Sub
 
     Private Sub FrmC_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        Label1.Text = AppState.TextValue31
+        Label1.Text = AppStateHolder.TextValue31
     End Sub
 End Class
 End Namespace

@@ -23,11 +23,11 @@ Public Class InputForm
     End Sub
 
     Private Sub InputForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        Label1.Text = AppState.TextValue28 & vbCrLf & AppState.TextValue31
+        Label1.Text = AppStateHolder.TextValue28 & vbCrLf & AppStateHolder.TextValue31
     End Sub
 
     Private Sub InputForm_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
-        AppState.TextValue30 = Text1.Text
+        AppStateHolder.TextValue30 = Text1.Text
     End Sub
 End Class
 End Namespace

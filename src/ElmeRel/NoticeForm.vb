@@ -19,7 +19,7 @@ Public Class NoticeForm
     End Sub
 
     Private Sub NoticeForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        Label1.Text = "已停止：" & AppState.TextValue18
+        Label1.Text = "已停止：" & AppStateHolder.TextValue18
     End Sub
 End Class
 End Namespace

@@ -19,7 +19,7 @@ Public Class SummaryForm
     End Sub
 
     Private Sub SummaryForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        Label1.Text = AppState.TextValue27 & "：已完成 " & AppState.NumberValue03 & " 行"
+        Label1.Text = AppStateHolder.TextValue27 & "：已完成 " & AppStateHolder.NumberValue03 & " 行"
     End Sub
 End Class
 End Namespace

@@ -33,9 +33,9 @@ Public Class 模板印N
 
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button1.Click
         If Text1.Text = "" Then MsgBox("请输入标记所在的列！") : Exit Sub
-        AppState.TextValue10 = If(Option1.Checked, "N模板", "Y模板")
-        AppState.TextValue11 = Text1.Text
-        AppState.TextValue12 = Text2.Text
+        AppStateHolder.TextValue10 = If(Option1.Checked, "N模板", "Y模板")
+        AppStateHolder.TextValue11 = Text1.Text
+        AppStateHolder.TextValue12 = Text2.Text
         Dim f As New 模板表
         f.Show()
         Close()

@@ -28,20 +28,20 @@ Partial Public Class 模板表
             AddInAccess.ThisAddIn.Application.Workbooks(Me._workbookName).Sheets(Me._sheetName).Activate
             ' Rows whose marker column already holds the marker value are skipped and not counted
             ' in D.
-            If AddInAccess.ThisAddIn.Application.Cells(G, 提示信息N.TextValue11).Value <> 提示信息N.TextValue12 Then
+            If AddInAccess.ThisAddIn.Application.Cells(G, AppStateHolder.TextValue11).Value <> AppStateHolder.TextValue12 Then
                 D = D + 1
-                If 提示信息N.TextValue41 = StringTable.Literals.GetString(164598) Then    '输出文件地址
-                    If Dir(提示信息N.TextValue21, vbNormal) = "" Then
-                        提示信息N.TextValue02 = StringTable.Literals.GetString(164606)
+                If AppStateHolder.TextValue41 = StringTable.Literals.GetString(164598) Then    '输出文件地址
+                    If Dir(AppStateHolder.TextValue21, vbNormal) = "" Then
+                        AppStateHolder.TextValue02 = StringTable.Literals.GetString(164606)
                     End If
                 Else
-                    If Len(提示信息N.TextValue06) <> 33 Then
-                        提示信息N.TextValue02 = StringTable.Literals.GetString(164622)
+                    If Len(AppStateHolder.TextValue06) <> 33 Then
+                        AppStateHolder.TextValue02 = StringTable.Literals.GetString(164622)
                     End If
                 End If
                 ' D + 94 > 100 holds from the 7th processed row on (7 + 94 = 101).
-                If Not 提示信息N.TextValue02 = StringTable.Literals.GetString(164638) And D + 94 > 100 Then
-                    提示信息N.TextValue18 = StringTable.Literals.GetString(164654)
+                If Not AppStateHolder.TextValue02 = StringTable.Literals.GetString(164638) And D + 94 > 100 Then
+                    AppStateHolder.TextValue18 = StringTable.Literals.GetString(164654)
                     A0.Show()
                     Exit For
                 End If
@@ -64,13 +64,13 @@ Partial Public Class 模板表
                     Cn = 数组2(K)
                     JZC(K) = AddInAccess.ThisAddIn.Application.Cells(G, Cn).Value   '获取其对应的依赖列的数值
                 Next
-                If 提示信息N.TextValue41 = StringTable.Literals.GetString(164742) Then    '输出文件地址
-                    If Dir(提示信息N.TextValue21, vbNormal) = "" Then
-                        提示信息N.TextValue02 = StringTable.Literals.GetString(164750)
+                If AppStateHolder.TextValue41 = StringTable.Literals.GetString(164742) Then    '输出文件地址
+                    If Dir(AppStateHolder.TextValue21, vbNormal) = "" Then
+                        AppStateHolder.TextValue02 = StringTable.Literals.GetString(164750)
                     End If
                 Else
-                    If Len(提示信息N.TextValue06) <> 33 Then
-                        提示信息N.TextValue02 = StringTable.Literals.GetString(164766)
+                    If Len(AppStateHolder.TextValue06) <> 33 Then
+                        AppStateHolder.TextValue02 = StringTable.Literals.GetString(164766)
                     End If
                 End If
                 AddInAccess.ThisAddIn.Application.Workbooks.Open(Me._workbookPath, 0)
@@ -98,7 +98,7 @@ Partial Public Class 模板表
                     ' placeholders.
                     If AddInAccess.ThisAddIn.Application.Sheets(键r).Visible = -1 Then
                         AddInAccess.ThisAddIn.Application.Sheets(键r).Select
-                        If 提示信息N.TextValue02 <> StringTable.Literals.GetString(164882) Then
+                        If AppStateHolder.TextValue02 <> StringTable.Literals.GetString(164882) Then
                             CallByName(CallByName(AddInAccess.ThisAddIn.Application.ActiveSheet, StringTable.Literals.GetString(164898), CallType.Get), StringTable.Literals.GetString(164920), CallType.Let, StringTable.Literals.GetString(164946))
                         End If
                         For n = 0 To J
@@ -151,7 +151,7 @@ Partial Public Class 模板表
                 ' entries.
                 ReDim JZC(500)
 
-                If Not 提示信息N.TextValue02 = StringTable.Literals.GetString(165238) And 标志N > 6 Then 提示信息N.TextValue18 = StringTable.Literals.GetString(165254) : A0.Show() : Exit For
+                If Not AppStateHolder.TextValue02 = StringTable.Literals.GetString(165238) And 标志N > 6 Then AppStateHolder.TextValue18 = StringTable.Literals.GetString(165254) : A0.Show() : Exit For
             End If
             Application.DoEvents()
 
@@ -162,21 +162,21 @@ Partial Public Class 模板表
         Next
         AddInAccess.ThisAddIn.Application.DisplayAlerts = True
         AddInAccess.ThisAddIn.Application.ScreenUpdating = True
-        If 提示信息N.TextValue41 = StringTable.Literals.GetString(165294) Then    '输出文件地址
-            If Dir(提示信息N.TextValue21, vbNormal) = "" Then
-                提示信息N.TextValue02 = StringTable.Literals.GetString(165302)
+        If AppStateHolder.TextValue41 = StringTable.Literals.GetString(165294) Then    '输出文件地址
+            If Dir(AppStateHolder.TextValue21, vbNormal) = "" Then
+                AppStateHolder.TextValue02 = StringTable.Literals.GetString(165302)
             End If
         Else
-            If Len(提示信息N.TextValue06) <> 33 Then
-                提示信息N.TextValue02 = StringTable.Literals.GetString(165318)
+            If Len(AppStateHolder.TextValue06) <> 33 Then
+                AppStateHolder.TextValue02 = StringTable.Literals.GetString(165318)
             End If
         End If
-        If 提示信息N.TextValue02 <> StringTable.Literals.GetString(165334) And D > 6 Then
+        If AppStateHolder.TextValue02 <> StringTable.Literals.GetString(165334) And D > 6 Then
             D = D - 1
         End If
         ' The summary shows only when no notice text was set, and it reports D as the count.
-        If 提示信息N.TextValue18 = "" Then
-            提示信息N.NumberValue03 = D : 提示信息N.TextValue27 = StringTable.Literals.GetString(165350)
+        If AppStateHolder.TextValue18 = "" Then
+            AppStateHolder.NumberValue03 = D : AppStateHolder.TextValue27 = StringTable.Literals.GetString(165350)
             Dim A1 As New SummaryForm
             A1.Show()
         End If

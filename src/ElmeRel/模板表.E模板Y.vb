@@ -50,21 +50,21 @@ Partial Public Class 模板表
         For k = nMODEcols To nPrintcopys
 
             CallByName(ExcelHost.AddInAccess.ThisAddIn.Application.Workbooks(_workbookName).Sheets(_sheetName), StringTable.Literals.GetString(165386), CallType.Method)
-            If CallByName(ExcelHost.AddInAccess.ThisAddIn.Application.Cells(k, AppState.TextValue11), StringTable.Literals.GetString(165406), CallType.Get) = AppState.TextValue12 Then
+            If CallByName(ExcelHost.AddInAccess.ThisAddIn.Application.Cells(k, AppStateHolder.TextValue11), StringTable.Literals.GetString(165406), CallType.Get) = AppStateHolder.TextValue12 Then
                 Column1 = Column1 + 1
 
-                If AppState.TextValue41 = StringTable.Literals.GetString(165420) Then
-                    If Dir(AppState.TextValue21, 0) = "" Then
-                        AppState.TextValue02 = "模板文件丢失！"
+                If AppStateHolder.TextValue41 = StringTable.Literals.GetString(165420) Then
+                    If Dir(AppStateHolder.TextValue21, 0) = "" Then
+                        AppStateHolder.TextValue02 = "模板文件丢失！"
                     End If
                 Else
-                    If Len(AppState.TextValue06) <> 33 Then
-                        AppState.TextValue02 = StringTable.Literals.GetString(165444)
+                    If Len(AppStateHolder.TextValue06) <> 33 Then
+                        AppStateHolder.TextValue02 = StringTable.Literals.GetString(165444)
                     End If
                 End If
                 ' The limit is met when the seventh matching row is reached, before it is filled.
-                If Not AppState.TextValue02 = StringTable.Literals.GetString(165460) And Column1 + 94 > 100 Then
-                    AppState.TextValue18 = "超过Excel活动对象限制（默认表容量100）"
+                If Not AppStateHolder.TextValue02 = StringTable.Literals.GetString(165460) And Column1 + 94 > 100 Then
+                    AppStateHolder.TextValue18 = "超过Excel活动对象限制（默认表容量100）"
                     a0.Show()
                     Exit For
                 End If
@@ -97,10 +97,10 @@ Partial Public Class 模板表
                 ' The copy has been read; closing it keeps one copy a row from piling up in Excel.
                 If ExcelHost.AddInAccess.ThisAddIn.Application.ActiveWorkbook.Name <> _workbookName Then ExcelHost.AddInAccess.ThisAddIn.Application.ActiveWorkbook.Close(SaveChanges:=False)
 
-                If AppState.TextValue41 = "Excel文件" Then
-                    If Dir(AppState.TextValue21, 0) = "" Then : AppState.TextValue02 = "模板文件丢失！" : End If
+                If AppStateHolder.TextValue41 = "Excel文件" Then
+                    If Dir(AppStateHolder.TextValue21, 0) = "" Then : AppStateHolder.TextValue02 = "模板文件丢失！" : End If
                 Else
-                    If Len(AppState.TextValue06) <> 33 Then : AppState.TextValue02 = "模板序列号不一致！" : End If
+                    If Len(AppStateHolder.TextValue06) <> 33 Then : AppStateHolder.TextValue02 = "模板序列号不一致！" : End If
                 End If
 
                 ' UpdateLinks 0 opens the template without refreshing external links.
@@ -130,7 +130,7 @@ Partial Public Class 模板表
                 For q0 = 1 To _sheetCount
                     If CallByName(ExcelHost.AddInAccess.ThisAddIn.Application.Sheets(q0), StringTable.Literals.GetString(165670), CallType.Get) = -1 Then
                         ExcelHost.AddInAccess.ThisAddIn.Application.Sheets(q0).Select()
-                        If AppState.TextValue02 <> "模板文件丢失！" Then
+                        If AppStateHolder.TextValue02 <> "模板文件丢失！" Then
                             CallByName(CallByName(ExcelHost.AddInAccess.ThisAddIn.Application.ActiveSheet, StringTable.Literals.GetString(165720), CallType.Get), StringTable.Literals.GetString(165742), CallType.Let, StringTable.Literals.GetString(165768))
                         End If
                         For i = 0 To MODEn
@@ -187,8 +187,8 @@ Partial Public Class 模板表
                 ' Clears the previous row's values so they cannot carry into the next row.
                 ReDim tMODEarr(500)
 
-                If Not AppState.TextValue02 = "模板文件丢失！" And R0 > 6 Then
-                    AppState.TextValue18 = "超过Excel活动对象限制（默认表容量100）"
+                If Not AppStateHolder.TextValue02 = "模板文件丢失！" And R0 > 6 Then
+                    AppStateHolder.TextValue18 = "超过Excel活动对象限制（默认表容量100）"
                     a0.Show()
                     Exit For
                 End If
@@ -203,21 +203,21 @@ Partial Public Class 模板表
         ExcelHost.AddInAccess.ThisAddIn.Application.ScreenUpdating = True
 
 
-        If AppState.TextValue41 = "Excel文件" Then
-            If Dir(AppState.TextValue21, 0) = "" Then : AppState.TextValue02 = "模板文件丢失！" : End If
+        If AppStateHolder.TextValue41 = "Excel文件" Then
+            If Dir(AppStateHolder.TextValue21, 0) = "" Then : AppStateHolder.TextValue02 = "模板文件丢失！" : End If
         Else
-            If Len(AppState.TextValue06) <> 33 Then : AppState.TextValue02 = "模板序列号不一致！" : End If
+            If Len(AppStateHolder.TextValue06) <> 33 Then : AppStateHolder.TextValue02 = "模板序列号不一致！" : End If
         End If
 
         ' Removes the row counted at the limit; seven matching rows are reported as six.
-        If Not AppState.TextValue02 = StringTable.Literals.GetString(166156) And Column1 > 6 Then
+        If Not AppStateHolder.TextValue02 = StringTable.Literals.GetString(166156) And Column1 > 6 Then
             Column1 = Column1 - 1
         End If
 
         ' The summary only appears when no limit message was set.
-        If AppState.TextValue18 = "" Then
-            AppState.NumberValue03 = Column1
-            AppState.TextValue27 = "成功"
+        If AppStateHolder.TextValue18 = "" Then
+            AppStateHolder.NumberValue03 = Column1
+            AppStateHolder.TextValue27 = "成功"
             ModeR = New SummaryForm
             ModeR.Show()
         End If
