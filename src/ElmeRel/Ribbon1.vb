@@ -760,21 +760,20 @@ Partial Public Class Ribbon1
         End If
     End Sub
 
-    Private Sub 关于软件_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles SplitButton1.Click
+    Private Sub 关于软件_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles SplitButton1.Click
         ' Each click creates a new modeless window, so repeated clicks open separate instances
         ' that do not share state.
         Dim atkp As New 关于软件()
         atkp.Show()
     End Sub
     ''' <summary>
-    ''' Wiring comes from the Handles clause, not the method name; this handler serves Button1, not
-    ''' Button4. SplitButton1 and Button1 both open the same about window.
+    ''' SplitButton1 and Button1 both open the same about window.
     ''' </summary>
-    Private Sub Button4_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button1.Click
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button1.Click
         Dim atkp As New 关于软件()
         atkp.Show()
     End Sub
-    Private Sub Button3_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button2.Click
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button2.Click
         Dim atkp As New Help()
         atkp.Show()
     End Sub
@@ -782,136 +781,136 @@ Partial Public Class Ribbon1
     ''' <summary>
     ''' Button4 and Button5 both open G填充序号.
     ''' </summary>
-    Private Sub Button7_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button4.Click
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button4.Click
         Dim apvk As New G填充序号()
         apvk.Show()
     End Sub
 
-    Private Sub Button8_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button5.Click
+    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button5.Click
         Dim apvk As New G填充序号()
         apvk.Show()
     End Sub
 
-    Private Sub Button39_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button6.Click
+    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button6.Click
         Dim apvk As New G重排序号()
         apvk.Show()
     End Sub
 
-    Private Sub Button10_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button3.Click
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button3.Click
         Dim apvk As New 定位()
         apvk.Show()
     End Sub
 
-    Private Sub Button9_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button7.Click
+    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button7.Click
         Dim apvk As New 目录文件夹()
         apvk.Show()
     End Sub
 
-    Private Sub Button37_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button8.Click
+    Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button8.Click
         Dim apvk As New G填充区域()
         apvk.Show()
     End Sub
 
-    Private Sub Button41_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button9.Click
+    Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button9.Click
         Dim apvk As New 数据对比()
         apvk.Show()
     End Sub
 
-    Private Sub Button44_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button10.Click
+    Private Sub Button10_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button10.Click
         Dim apvk As New 删除某内容所在行()
         apvk.Show()
 
     End Sub
 
-    Private Sub Button45_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button11.Click
+    Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button11.Click
         Dim apvk As New 数据替换()
 
         apvk.Show()
     End Sub
 
-    Private Sub Button14_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button12.Click
+    Private Sub Button12_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button12.Click
         Dim apvk As New 单元格格式()
         apvk.Show()
     End Sub
 
-    Private Sub Button13_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button13.Click
+    Private Sub Button13_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button13.Click
         Dim apvk As New 删除某表()
         apvk.Show()
     End Sub
 
-    Private Sub Button24_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button14.Click
+    Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button14.Click
         Dim apvk As New 数据合并汇总()
         apvk.Show()
     End Sub
 
-    Private Sub Button22_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button15.Click
+    Private Sub Button15_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button15.Click
         Dim apvk As New 多表合并()
         apvk.Show()
     End Sub
 
-    Private Sub Button18_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button17.Click
+    Private Sub Button17_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button17.Click
         Dim apvk As New 打印项()
         apvk.Show()
 
     End Sub
 
-    Private Sub Button19_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button18.Click
+    Private Sub Button18_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button18.Click
         Dim apvk As New 顺序打印()
         apvk.Show()
     End Sub
 
-    Private Sub Button16_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button19.Click
+    Private Sub Button19_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button19.Click
         Dim apvk As New 筛选打印()
         apvk.Show()
     End Sub
 
-    Private Sub Button21_Click_1(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button21.Click
+    Private Sub Button21_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button21.Click
         Dim apvk As New 查找打印()
         apvk.Show()
     End Sub
 
-    Private Sub Button6_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button22.Click
+    Private Sub Button22_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button22.Click
         Dim apvk As New 复制相应列()
         apvk.Show()
     End Sub
 
-    Private Sub Button5_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button23.Click
+    Private Sub Button23_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button23.Click
         Dim apvk As New 合并同名表()
         apvk.Show()
     End Sub
 
 
-    Private Sub Button28_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button24.Click
+    Private Sub Button24_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button24.Click
         Dim apvk As New 销售排名()
         apvk.Show()
     End Sub
 
-    Private Sub Button31_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button25.Click
+    Private Sub Button25_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button25.Click
         Dim apvk As New 下拉列表()
         apvk.Show()
     End Sub
 
-    Private Sub Button30_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button27.Click
+    Private Sub Button27_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button27.Click
         Dim apvk As New 导出为文本()
         apvk.Show()
     End Sub
 
-    Private Sub Button35_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button28.Click
+    Private Sub Button28_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button28.Click
         Dim apvk As New 提取数据到文本()
         apvk.Show()
     End Sub
 
-    Private Sub Button34_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button26.Click
+    Private Sub Button26_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button26.Click
         Dim apvk As New 插入图片()
         apvk.Show()
     End Sub
 
-    Private Sub Button43_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button29.Click
+    Private Sub Button29_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button29.Click
         Dim apvk As New 彩票()
         apvk.Show()
     End Sub
 
-    Private Sub Button33_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button30.Click
+    Private Sub Button30_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button30.Click
         On Error Resume Next
         ' On Error Resume Next here means a failure while creating or showing 数据恢复 is silently
         ' ignored.
@@ -920,61 +919,61 @@ Partial Public Class Ribbon1
         apvk.Show()
     End Sub
 
-    Private Sub Button12_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button31.Click
+    Private Sub Button31_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button31.Click
         Dim apvk As New Fs整理桌面()
         apvk.Show()
     End Sub
-    Private Sub Button32_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button32.Click
+    Private Sub Button32_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button32.Click
         Dim apvk As New 推荐工具()
         apvk.Show()
     End Sub
 
-    Private Sub Button15_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button35.Click
+    Private Sub Button35_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button35.Click
         Dim apvk As New 格式转换()
         apvk.Show()
     End Sub
 
-    Private Sub Button17_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button34.Click
+    Private Sub Button34_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button34.Click
         Dim apvk As New 图片转PDF()
         apvk.Show()
     End Sub
 
-    Private Sub Button26_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button33.Click
+    Private Sub Button33_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button33.Click
         Dim apvk As New 自由排序()
         apvk.Show()
     End Sub
 
-    Private Sub Button27_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button36.Click
+    Private Sub Button36_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button36.Click
         Dim apvk As New 查找文件打印()
         apvk.Show()
     End Sub
 
-    Private Sub Button20_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button37.Click
+    Private Sub Button37_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button37.Click
         Dim apvk As New 提取数据()
         apvk.Show()
     End Sub
 
-    Private Sub Button42_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button38.Click
+    Private Sub Button38_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button38.Click
         Dim apvk As New 查找替换txt()
         apvk.Show()
     End Sub
 
-    Private Sub Button40_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button39.Click
+    Private Sub Button39_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button39.Click
         Dim apvk As New 模板表()
         apvk.Show()
     End Sub
 
-    Private Sub Button23_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button40.Click
+    Private Sub Button40_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button40.Click
         Dim apvk As New 模板表()
         apvk.Show()
     End Sub
 
-    Private Sub Button36_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button41.Click
+    Private Sub Button41_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button41.Click
         Dim apvk As New 自由数字排序()
         apvk.Show()
     End Sub
 
-    Private Sub Button38_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button42.Click
+    Private Sub Button42_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button42.Click
         Dim apvk As New G数字自动补零()
         apvk.Show()
     End Sub
@@ -983,22 +982,22 @@ Partial Public Class Ribbon1
     ''' Button43 is set to Visible = False in InitializeComponent, so this handler can only run if
     ''' that button is shown again.
     ''' </summary>
-    Private Sub Button29_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button43.Click
+    Private Sub Button43_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button43.Click
         Dim apvk As New 查找网页修改()
         apvk.Show()
     End Sub
 
-    Private Sub Button25_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button44.Click
+    Private Sub Button44_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button44.Click
         Dim apvk As New G无格式复制()
         apvk.Show()
     End Sub
 
-    Private Sub Button11_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button16.Click
+    Private Sub Button16_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button16.Click
         Dim apvk As New 模板印N()
         apvk.Show()
     End Sub
 
-    Private Sub Button1_Click(ByVal e As System.Object, ByVal o As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button20.Click
+    Private Sub Button20_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button20.Click
         Dim apvk As New 模板印N()
         apvk.Show()
     End Sub

@@ -8,7 +8,7 @@ Partial Public Class 模板表
     Dim _textValue5 As String
     Dim _textValue4 As String
 
-    Private Sub OnConfirmClick(ByVal e As System.Object, ByVal o As System.EventArgs) Handles Button1.Click
+    Private Sub OnConfirmClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         On Error Resume Next
         ' Text22 is filled from cell A3 by Button5, so an empty box means no sheet has been read;
         ' then, or when a row box holds no number, only a message is shown.
@@ -60,7 +60,7 @@ Partial Public Class 模板表
         End If
     End Sub
 
-    Private Sub SaveSettings(ByVal e As System.Object, ByVal o As System.EventArgs) Handles Button3.Click
+    Private Sub SaveSettings(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         On Error Resume Next
         Dim txe As String
         Dim f2 As FrmC
@@ -81,7 +81,7 @@ Partial Public Class 模板表
         f2.ShowDialog()
     End Sub
 
-    Private Sub InitWorkbookSource(ByVal e As System.Object, ByVal o As System.EventArgs) Handles Button4.Click, Option1.Click, Option2.Click
+    Private Sub InitWorkbookSource(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click, Option1.Click, Option2.Click
         On Error Resume Next
         If Option1.Checked = True Then
             _textValue5 = ExcelHost.AddInAccess.ThisAddIn.Application.ActiveWorkbook.Name
@@ -96,7 +96,7 @@ Partial Public Class 模板表
         End If
     End Sub
 
-    Private Sub ShowActiveWorkbookInfo(ByVal e As System.Object, ByVal o As System.EventArgs) Handles Button5.Click, Text2.Click
+    Private Sub ShowActiveWorkbookInfo(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click, Text2.Click
         On Error Resume Next
         _workbookName = ExcelHost.AddInAccess.ThisAddIn.Application.ActiveWorkbook.Name
         _sheetName = ExcelHost.AddInAccess.ThisAddIn.Application.ActiveSheet().Name
@@ -105,7 +105,7 @@ Partial Public Class 模板表
         Me.Text22.Text = ExcelHost.AddInAccess.ThisAddIn.Application.ActiveSheet.Range("A3").Text
     End Sub
 
-    Private Sub ClearSharedState(ByVal e As System.Object, ByVal o As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub ClearSharedState(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         On Error Resume Next
         AppStateHolder.TextValue10 = ""
         AppStateHolder.TextValue11 = ""
@@ -113,7 +113,7 @@ Partial Public Class 模板表
 
     End Sub
 
-    Private Sub LoadSettings(ByVal e As System.Object, ByVal o As System.EventArgs) Handles MyBase.Load
+    Private Sub LoadSettings(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         On Error Resume Next
 
         ' This flag limits the fxh window to one showing while it keeps this value.
