@@ -42,31 +42,7 @@ Partial Class 模板表
     Friend WithEvents StatusLabel As System.Windows.Forms.Label
     Friend WithEvents DetailLabel As System.Windows.Forms.Label
     Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
-    ''' <summary>
-    ''' The timer is private and reached only through GetRefreshTimer and SetRefreshTimer, so its
-    ''' Tick handler is attached and detached whenever it is replaced.
-    ''' </summary>
-    Private _timer1 As System.Windows.Forms.Timer
-
-    Friend Overridable Function GetRefreshTimer() As System.Windows.Forms.Timer
-        Return _timer1
-    End Function
-
-    ''' <summary>
-    ''' Synchronized locks on this form instance, so two concurrent swaps cannot interleave the
-    ''' detach and attach steps.
-    ''' </summary>
-    <System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)>
-    Friend Overridable Sub SetRefreshTimer(ByVal WithEventsValue As System.Windows.Forms.Timer)
-        ' A fresh delegate for the same method and target compares equal to the one attached
-        ' earlier, so RemoveHandler still finds it.
-        Dim handler As New System.EventHandler(AddressOf OnRefreshTimerTick)
-        ' Detach before reassigning; otherwise the old timer keeps calling OnRefreshTimerTick.
-        If _timer1 IsNot Nothing Then RemoveHandler _timer1.Tick, handler
-        _timer1 = WithEventsValue
-        ' Passing Nothing only detaches, leaving no timer wired.
-        If _timer1 IsNot Nothing Then AddHandler _timer1.Tick, handler
-    End Sub
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
 
     Friend WithEvents Label18 As System.Windows.Forms.Label
     Friend WithEvents SelectionComboBox As System.Windows.Forms.ComboBox
@@ -132,7 +108,7 @@ Partial Class 模板表
         Button2 = New Button With {.Text = "关闭", .Location = New Point(298, 360)}
         ExtraButton = New Button With {.Visible = False}
         Controls.AddRange({GroupBox3, Label17, ProgressBar1, StatusLabel, DetailLabel, Button6, GroupBox2, Label35, Text33, Label36, Label18, SelectionComboBox, Button3, Button1, Button2, ExtraButton})
-        SetRefreshTimer(New Timer(components))
+        Timer1 = New Timer(components)
         Text = "模板打印"
         ClientSize = New Size(440, 394)
     End Sub

@@ -180,8 +180,8 @@ Partial Public Class 模板表
                 Exit For
             End If
             Application.DoEvents()
-            GetRefreshTimer().Enabled = True
-            GetRefreshTimer().Interval = 500
+            Timer1.Enabled = True
+            Timer1.Interval = 500
             Application.DoEvents()
         Next
         ExcelHost.AddInAccess.ThisAddIn.Application.DisplayAlerts = True

@@ -155,8 +155,8 @@ Partial Public Class 模板表
             End If
             Application.DoEvents()
 
-            GetRefreshTimer().Enabled = True
-            GetRefreshTimer().Interval = 1000
+            Timer1.Enabled = True
+            Timer1.Interval = 1000
             Application.DoEvents()
 
         Next

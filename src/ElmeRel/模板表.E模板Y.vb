@@ -194,8 +194,8 @@ Partial Public Class 模板表
                 End If
             End If
             Application.DoEvents()
-            GetRefreshTimer().Enabled = True
-            GetRefreshTimer().Interval = 1000
+            Timer1.Enabled = True
+            Timer1.Interval = 1000
 
             Application.DoEvents()
         Next k

@@ -190,9 +190,9 @@ Partial Public Class 模板表
         AppStateHolder.TextValue06 = Key.GetValue("Serial")
     End Sub
 
-    Private Sub OnRefreshTimerTick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Timer1.Tick
         On Error Resume Next
-        If _isRunning = False Then GetRefreshTimer().Enabled = False : Exit Sub
+        If _isRunning = False Then Timer1.Enabled = False : Exit Sub
         If ProgressBar1.Value < ProgressBar1.Maximum Then ProgressBar1.Value = ProgressBar1.Value + 1
         StatusLabel.Text = "正在生成，请稍候……"
         DetailLabel.Text = ProgressBar1.Value & " / " & ProgressBar1.Maximum
