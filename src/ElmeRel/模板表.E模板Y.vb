@@ -14,7 +14,7 @@ Partial Public Class 模板表
         Dim arr() As String
         Dim jcbhdarr() As String
         Dim E As Long, n0 As String, SHEETS() As String, ZBook As String, nBook As Long
-        Dim nMODEcols As Long, nPrintcopys As Long, THCopys As Long
+        Dim nFirstRow As Long, nLastRow As Long, THCopys As Long
         Dim MODEn As Long
         Dim ModeR As SummaryForm
         Dim Column1 As Long
@@ -30,8 +30,8 @@ Partial Public Class 模板表
         R0 = -1
 
         arr = Nothing : jcbhdarr = Nothing
-        nMODEcols = Text21.Text * 1
-        nPrintcopys = Text22.Text * 1
+        nFirstRow = Text21.Text * 1
+        nLastRow = Text22.Text * 1
         THCopys = Text33.Text * 1
 
         S = Text4.Text
@@ -47,7 +47,7 @@ Partial Public Class 模板表
         Next j
         MODEn = M
 
-        For k = nMODEcols To nPrintcopys
+        For k = nFirstRow To nLastRow
 
             CallByName(ExcelHost.AddInAccess.ThisAddIn.Application.Workbooks(_workbookName).Sheets(_sheetName), StringTable.Literals.GetString(165386), CallType.Method)
             If CallByName(ExcelHost.AddInAccess.ThisAddIn.Application.Cells(k, AppStateHolder.TextValue11), StringTable.Literals.GetString(165406), CallType.Get) = AppStateHolder.TextValue12 Then

@@ -75,11 +75,11 @@ Partial Public Class 模板表
             For J键 = H1 To H2
                 If CallByName(ExcelHost.AddInAccess.ThisAddIn.Application.Cells(J键, AppStateHolder.TextValue11), StringTable.Literals.GetString(162850), CallType.Get) <> AppStateHolder.TextValue12 Then             '判断列内是否有注释，是否跳过
                     If SZD = 0 Then
-                        J编辑 = J编辑 & CallByName(ExcelHost.AddInAccess.ThisAddIn.Application.Cells(J键, PJcst), StringTable.Literals.GetString(162864), CallType.Get) & CStr("    =" + CStr("'")) & CStr("    &" + CStr(""""))
+                        J编辑 = J编辑 & CallByName(ExcelHost.AddInAccess.ThisAddIn.Application.Cells(J键, PJcst), StringTable.Literals.GetString(162864), CallType.Get) & "    ='    &"""
                     Else
                         For ZD = 0 To SZD
                             ZDM = ZJshuzu(ZD)
-                            J编辑 = J编辑 & CallByName(ExcelHost.AddInAccess.ThisAddIn.Application.Cells(J键, ZDM), StringTable.Literals.GetString(162914), CallType.Get) & CStr("&" + CStr(""""))
+                            J编辑 = J编辑 & CallByName(ExcelHost.AddInAccess.ThisAddIn.Application.Cells(J键, ZDM), StringTable.Literals.GetString(162914), CallType.Get) & "&"""
                         Next ZD
                     End If
                     J编辑 = J编辑 + """" + vbNewLine
@@ -89,11 +89,11 @@ Partial Public Class 模板表
             For J键 = H1 To H2
                 If CallByName(ExcelHost.AddInAccess.ThisAddIn.Application.Cells(J键, AppStateHolder.TextValue11), StringTable.Literals.GetString(162954), CallType.Get) = AppStateHolder.TextValue12 Then             '判断列内是否有注释，是否跳过
                     If SZD = 0 Then
-                        J编辑 = J编辑 & CallByName(ExcelHost.AddInAccess.ThisAddIn.Application.Cells(J键, PJcst), StringTable.Literals.GetString(162968), CallType.Get) & CStr("&'""") & CStr(" &" + CStr(""""))
+                        J编辑 = J编辑 & CallByName(ExcelHost.AddInAccess.ThisAddIn.Application.Cells(J键, PJcst), StringTable.Literals.GetString(162968), CallType.Get) & "&'"" &"""
                     Else
                         For ZD = 0 To SZD
                             ZDM = ZJshuzu(ZD)
-                            J编辑 = J编辑 & CallByName(ExcelHost.AddInAccess.ThisAddIn.Application.Cells(J键, ZDM), StringTable.Literals.GetString(163018), CallType.Get) & CStr("&" + CStr(""""))
+                            J编辑 = J编辑 & CallByName(ExcelHost.AddInAccess.ThisAddIn.Application.Cells(J键, ZDM), StringTable.Literals.GetString(163018), CallType.Get) & "&"""
                         Next ZD
                     End If
                     J编辑 = J编辑 + """" + vbNewLine
@@ -102,11 +102,11 @@ Partial Public Class 模板表
         Else
             For J键 = H1 To H2
                 If SZD = 0 Then
-                    J编辑 = J编辑 & CallByName(ExcelHost.AddInAccess.ThisAddIn.Application.Cells(J键, PJcst), StringTable.Literals.GetString(163050), CallType.Get) & CStr("&'""") & CStr(" &" + CStr(""""))
+                    J编辑 = J编辑 & CallByName(ExcelHost.AddInAccess.ThisAddIn.Application.Cells(J键, PJcst), StringTable.Literals.GetString(163050), CallType.Get) & "&'"" &"""
                 Else
                     For ZD = 0 To SZD
                         ZDM = ZJshuzu(ZD)
-                        J编辑 = J编辑 & CallByName(ExcelHost.AddInAccess.ThisAddIn.Application.Cells(J键, ZDM), StringTable.Literals.GetString(163100), CallType.Get) & CStr("&" + CStr(""""))
+                        J编辑 = J编辑 & CallByName(ExcelHost.AddInAccess.ThisAddIn.Application.Cells(J键, ZDM), StringTable.Literals.GetString(163100), CallType.Get) & "&"""
                     Next ZD
 
                 End If
@@ -120,13 +120,13 @@ Partial Public Class 模板表
             S路径 = S路径 & _outputSuffix
         End If
 
-        X执行 = CStr(Environ("HOMEDRIVE")) + "\bat\J编辑.vbs"
+        X执行 = Environ("HOMEDRIVE") + "\bat\J编辑.vbs"
         My.Computer.FileSystem.WriteAllText(X执行, S路径, False, System.Text.Encoding.Default)
         If Dir(X执行, vbNormal) = "" Then
             X执行 = AppDomain.CurrentDomain.BaseDirectory + "bat\J编辑.vbs"
             My.Computer.FileSystem.WriteAllText(X执行, S路径, False, System.Text.Encoding.Default)
         End If
-        B执行 = CStr(Environ("HOMEDRIVE")) + "\bat\B编辑.bat"
+        B执行 = Environ("HOMEDRIVE") + "\bat\B编辑.bat"
         My.Computer.FileSystem.WriteAllText(B执行, J编辑, False, System.Text.Encoding.Default)
         If Dir(B执行, vbNormal) = "" Then
             B执行 = AppDomain.CurrentDomain.BaseDirectory + "bat\B编辑.bat"

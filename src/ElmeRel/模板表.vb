@@ -5,8 +5,8 @@ Partial Public Class 模板表
     Inherits System.Windows.Forms.Form
 
     Dim _printerName As String
-    Dim _textValue5 As String
-    Dim _textValue4 As String
+    Dim _templateName As String
+    Dim _workbookFolder As String
 
     Private Sub OnConfirmClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         On Error Resume Next
@@ -84,9 +84,9 @@ Partial Public Class 模板表
     Private Sub InitWorkbookSource(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click, Option1.Click, Option2.Click
         On Error Resume Next
         If Option1.Checked = True Then
-            _textValue5 = ExcelHost.AddInAccess.ThisAddIn.Application.ActiveWorkbook.Name
+            _templateName = ExcelHost.AddInAccess.ThisAddIn.Application.ActiveWorkbook.Name
             _workbookPath = ExcelHost.AddInAccess.ThisAddIn.Application.ActiveWorkbook.FullName
-            Text1.Text = _textValue5
+            Text1.Text = _templateName
             _sheetCount = ExcelHost.AddInAccess.ThisAddIn.Application.ActiveWorkbook.Sheets.Count
         Else
             ' The dialog stays hidden while 添加文档 runs and is shown again afterwards.
@@ -100,7 +100,7 @@ Partial Public Class 模板表
         On Error Resume Next
         _workbookName = ExcelHost.AddInAccess.ThisAddIn.Application.ActiveWorkbook.Name
         _sheetName = ExcelHost.AddInAccess.ThisAddIn.Application.ActiveSheet().Name
-        _textValue4 = ExcelHost.AddInAccess.ThisAddIn.Application.ActiveWorkbook.Path
+        _workbookFolder = ExcelHost.AddInAccess.ThisAddIn.Application.ActiveWorkbook.Path
         Me.Text2.Text = _workbookName + "," + _sheetName
         Me.Text22.Text = ExcelHost.AddInAccess.ThisAddIn.Application.ActiveSheet.Range("A3").Text
     End Sub
