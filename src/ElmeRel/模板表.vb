@@ -65,15 +65,12 @@ Partial Public Class 模板表
         Dim txe As String
         Dim f2 As FrmC
         Dim lm As RegistryKey, Key As RegistryKey
-        Dim t3 As String = Text3.Text
-        Dim t4 As String = Text4.Text
-        Dim t21 As String = Text21.Text
         lm = Registry.CurrentUser
         Key = lm.OpenSubKey(StringTable.Literals.GetString(166290), True)
         If Key Is Nothing Then
             Key = lm.CreateSubKey(StringTable.Literals.GetString(166324))
         End If
-        txe = t3 & StringTable.Literals.GetString(166358) & t4 & StringTable.Literals.GetString(166364) & t21
+        txe = Text3.Text & StringTable.Literals.GetString(166358) & Text4.Text & StringTable.Literals.GetString(166364) & Text21.Text
         Key.SetValue(StringTable.Literals.GetString(166370), txe)
         Key.Close()
         AppStateHolder.TextValue31 = StringTable.Literals.GetString(166390)
@@ -126,12 +123,11 @@ Partial Public Class 模板表
         Me.TopMost = True
 
 
-        Dim txe As String, Textx As String
+        Dim txe As String
         Dim lm As RegistryKey = Registry.CurrentUser
         Dim Key As RegistryKey = lm.OpenSubKey("Software\齐鲁\JHConfig")
-        Textx = Key.GetValue("TextXfile")
+        txe = Key.GetValue("TextXfile")
         Key.Close()
-        txe = Textx
 
 
         Dim arr1() As String
